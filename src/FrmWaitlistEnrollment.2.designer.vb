@@ -1,0 +1,56 @@
+Partial Friend NotInheritable Class FrmWaitlistEnrollment
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents BtnExit As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents BtnNext As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents BtnBack As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents TabPageAccount As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents CBEAccountKey As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents RGAccountKey As DevExpress.XtraEditors.RadioGroup
+    Friend WithEvents TEAccountKey As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents TabPageChild As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents TabControl As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents PopupMenu1 As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents BarManager1 As DevExpress.XtraBars.BarManager
+    Friend WithEvents barDockControlTop As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlBottom As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlLeft As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents barDockControlRight As DevExpress.XtraBars.BarDockControl
+    Friend WithEvents DDBtnAddChild As DevExpress.XtraEditors.DropDownButton
+    Friend WithEvents BarBtnAddExistingChild As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarBtnAddNewChild As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BtnEnroll As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents PopupMenu2 As DevExpress.XtraBars.PopupMenu
+    Friend WithEvents BarBtnReplaceExistingSponsor As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents BarBtnReplaceWithNewSponsor As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents GC_Sponsor As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GVAddress As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents colAddress1 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colAddress2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colCity As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colRegion As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colPostalCode As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colisPrimaryPhysical As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colisMailing As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colAddressId As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colComment2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colIsDirty2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colIsInEdit2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colIsNew2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colPersonId2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colPrimaryKey2 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colSortOrder As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents GVPhone As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents colPhoneNumberTId As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents LUE_PhoneType As DevExpress.XtraEditors.Repository.RepositoryItemLookUpEdit
+    Friend WithEvents colAreaCode As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colPhone As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colComment3 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colPhoneId As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colIsDirty3 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colIsInEdit3 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colIsNew3 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colPersonId3 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colPrimaryKey3 As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colSortOrder1 As DevExpress.XtraGrid.Columns.GridColumn
+End Class
