@@ -52,16 +52,10 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
 #Region "Properties"
 
     Private maxSize As New Drawing.Size()
-    Public Shared ReadOnly Property UserId As Integer
-        Get
-            Return _userID
-        End Get
-    End Property
 
 #End Region
 
 #Region "Public Vars"
-    Public Property RefreshParent As Boolean = False
 #End Region
 
 #Region "Methods"

@@ -137,13 +137,13 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
     ''' DirectCast, so a DBNull in any of them throws. DOB is read as a String, so the row must come
     ''' from a Sponsor table built with a version other than 1.
     ''' </summary>
-    Private Function ConvertSponsorToPerson(dict As Dictionary(Of Integer, DataRow), sponsorId As Integer) As Person
+    Private Function ConvertSponsorToPerson(dict As Dictionary(Of Integer, DataRow), sponsorId As Integer) As Support.Person
 
         Try
             Dim dr As DataRow = dict.Item(sponsorId)
-            Dim sponsorPerson As Person
+            Dim sponsorPerson As Support.Person
 
-            sponsorPerson = New Person
+            sponsorPerson = New Support.Person
             With sponsorPerson
                 .LastName = DirectCast(dr.Item("LastName"), String)
                 .FirstName = DirectCast(dr.Item("FirstName"), String)

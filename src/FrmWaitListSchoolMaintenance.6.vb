@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
             sponsorRow("CRMInfo") = FormatCRMInformation("Do Not Text", sponsorRow("CRMInfo"), sp.DoNotText.ToString)
 
             sponsorRow("CRMInfo") = FormatCRMInformation("Notes", sponsorRow("CRMInfo"), sp.Comments)
-            sponsorRow("CRMInfo") = FormatCRMInformation("Date Added", sponsorRow("CRMInfo"), sp.Sponsor.AddedDate?.ToShortDateString())
+            sponsorRow("CRMInfo") = FormatCRMInformation("Date Added", sponsorRow("CRMInfo"), If(String.IsNullOrEmpty(sp.Sponsor.AddedDate), Nothing, CDate(sp.Sponsor.AddedDate).ToShortDateString()))
 
             ' CStr fails on DBNull, so InitializeSponsorRow must leave CRMInfo holding a string.
             crmInfo = CStr(sponsorRow("CRMInfo"))
@@ -205,11 +205,11 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
                 End If
 
                 childRow("CRMInfo") = FormatCRMInformation("Child of Staff", childRow("CRMInfo"), ch.IsChildOfStaff.ToString)
-                childRow("CRMInfo") = FormatCRMInformation("Date Added", childRow("CRMInfo"), ch.AddedDate?.ToShortDateString())
+                childRow("CRMInfo") = FormatCRMInformation("Date Added", childRow("CRMInfo"), If(String.IsNullOrEmpty(ch.AddedDate), Nothing, CDate(ch.AddedDate).ToShortDateString()))
 
                 If ch.StatusDetails IsNot Nothing Then
-                    childRow("CRMInfo") = FormatCRMInformation("Expected Start Date", childRow("CRMInfo"), ch.StatusDetails.ExpectedStartDate?.ToShortDateString())
-                    childRow("CRMInfo") = FormatCRMInformation("Wait List Date", childRow("CRMInfo"), ch.StatusDetails.WaitListDate?.ToShortDateString())
+                    childRow("CRMInfo") = FormatCRMInformation("Expected Start Date", childRow("CRMInfo"), If(String.IsNullOrEmpty(ch.StatusDetails.ExpectedStartDate), Nothing, CDate(ch.StatusDetails.ExpectedStartDate).ToShortDateString()))
+                    childRow("CRMInfo") = FormatCRMInformation("Wait List Date", childRow("CRMInfo"), If(String.IsNullOrEmpty(ch.StatusDetails.WaitListDate), Nothing, CDate(ch.StatusDetails.WaitListDate).ToShortDateString()))
 
                     If ch.StatusDetails.WaitListPriority IsNot Nothing Then
                         If ch.StatusDetails.WaitListPriority.Values IsNot Nothing Then

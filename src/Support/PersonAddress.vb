@@ -12,7 +12,7 @@ Namespace Support
     ''' Represents a person's address.
     ''' </summary>
     ''' <remarks></remarks>
-    Public NotInheritable Class PersonAddress : Inherits TelmeTia.Support.Base.EditableDataType : Implements ISortable
+    Public NotInheritable Class PersonAddress : Inherits Global.TelmeTia.Support.Base.EditableDataType : Implements ISortable
 
 
 #Region " Variables "

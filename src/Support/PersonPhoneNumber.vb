@@ -12,7 +12,7 @@ Namespace Support
     ''' Represents a person's phone number.
     ''' </summary>
     ''' <remarks></remarks>
-    Public NotInheritable Class PersonPhoneNumber : Inherits TelmeTia.Support.Base.EditableDataType : Implements ISortable
+    Public NotInheritable Class PersonPhoneNumber : Inherits Global.TelmeTia.Support.Base.EditableDataType : Implements ISortable
 
 
 #Region " Variables "

@@ -27,7 +27,7 @@ Public NotInheritable Class School
         SetNewFlag(False)
     End Sub
 
-    Public Shared Function Load(ByVal schoolId As Integer) As School
+    Public Overloads Shared Function Load(ByVal schoolId As Integer) As School
         ' The initializer goes through the SchoolId setter, which clears the new flag before the
         ' read. A schoolId of 0 is the default value, so it does not change the flag.
         Dim newObject = New School With {.SchoolId = schoolId}
@@ -387,7 +387,7 @@ Public NotInheritable Class School
         End Get
     End Property
 
-    Public Sub Load(ByVal schoolOnlyLogo As Boolean)
+    Public Overloads Sub Load(ByVal schoolOnlyLogo As Boolean)
         InternalRead(schoolOnlyLogo)
     End Sub
 

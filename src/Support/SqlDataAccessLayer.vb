@@ -48,6 +48,10 @@ Namespace Support
 		Private Shared _callDurationBegin As DateTime
 		Private Const DEFAULT_COMMAND_TIMEOUT As Integer = 300 ' The default timeout is currently set to 5 minutes.
 		Private _hasFailoverPartner As Boolean = False
+		''' <summary>
+		''' The type set through the CommandType property, used by the CommandText setter.
+		''' </summary>
+		Private _requestedCommandType As CommandType = CommandType.StoredProcedure
 
 #End Region
 
@@ -281,6 +285,74 @@ Namespace Support
 
 			End Set
 
+		End Property
+
+		''' <summary>
+		''' 	The command type that the next CommandText assignment is sent with.
+		''' </summary>
+		''' <remarks>
+		''' 	<para>Reading it returns the type in effect on the command, which is Text when
+		''' 	the last CommandText was recognised as a statement by the Query setter.</para>
+		''' </remarks>
+		Public Property CommandType As CommandType
+			Get
+
+				CheckCommand()
+				Return _dbCommand.CommandType
+
+			End Get
+			Set(value As CommandType)
+
+				CheckCommand()
+				_requestedCommandType = value
+				_dbCommand.CommandType = value
+
+			End Set
+		End Property
+
+		''' <summary>
+		''' 	The command text. Setting it goes through Query with the last CommandType set
+		''' 	(StoredProcedure by default), so SELECT/INSERT/UPDATE/DELETE/BEGIN text runs as
+		''' 	Text, and the parameters are cleared.
+		''' </summary>
+		Public Property CommandText As String
+			Get
+
+				Return Query
+
+			End Get
+			Set(value As String)
+
+				Query(_requestedCommandType) = value
+
+			End Set
+		End Property
+
+		''' <summary>
+		''' 	Sets the command type and text in one call, through Query.
+		''' </summary>
+		Public Sub SetCommand(commandType As CommandType, commandText As String)
+
+			Query(commandType) = commandText
+
+		End Sub
+
+		''' <summary>
+		''' 	Default property, so that dal(CommandType.StoredProcedure) = "name" works; the same
+		''' 	as Query(commandType). (Query itself cannot be Default: its only parameter is
+		''' 	optional.)
+		''' </summary>
+		Default Public Property Item(commandType As CommandType) As String
+			Get
+
+				Return Query(commandType)
+
+			End Get
+			Set(value As String)
+
+				Query(commandType) = value
+
+			End Set
 		End Property
 
 #End Region

@@ -6,7 +6,7 @@ Namespace Support
 ''' all throw NotSupportedException.
 ''' </summary>
 Public NotInheritable Class UserDefinedData
-    Inherits TelmeTia.Support.Base.EditableDataType
+    Inherits Global.TelmeTia.Support.Base.EditableDataType
 
     Private _userDefinedDataId As Integer
     Private _userDefinedFieldId As Integer

@@ -20,7 +20,7 @@ Namespace Support
     ''' an EmployeeId is stored in the Zalnevel database.
     ''' </summary>
     ''' <remarks></remarks>
-    Public NotInheritable Class ZalneVelUser : Inherits TelmeTia.Support.Base.EditableDataType
+    Public NotInheritable Class ZalneVelUser : Inherits Global.TelmeTia.Support.Base.EditableDataType
 
 #Region " Variables "
         Private _zalneVelUserId As Integer

@@ -285,7 +285,7 @@ Namespace Support.Base
 			' code to insert object data into database
 			Using AdoHelper As New SqlDataAccessLayer
 				With AdoHelper
-					.CreateConnection(TelmeTia.DatabaseHelper.ConnectionString, existingTransaction)
+					.CreateConnection(DatabaseHelper.ConnectionString, existingTransaction)
 
 					' Runs in the caller's transaction when one is passed. The key returned by the
 					' procedure goes through the PrimaryKey setter, which clears the new flag
@@ -334,7 +334,7 @@ Namespace Support.Base
 
 			Using AdoHelper As New SqlDataAccessLayer
 				With AdoHelper
-					.CreateConnection(TelmeTia.DatabaseHelper.ConnectionString)
+					.CreateConnection(DatabaseHelper.ConnectionString)
 
 					.CommandType = CommandType.StoredProcedure
 					.CommandText() = ReadStoredProcedureName

@@ -14,7 +14,7 @@ Namespace Support.Collections
         ''' never reached and the list keeps every item.
         ''' </summary>
         Public Overrides Sub Delete(ByVal existingTransaction As SqlTransaction)
-            For Each item In Items
+            For Each item As PersonAddress In Items
                 item.Delete(existingTransaction)
             Next
             ' The list is cleared only after every delete succeeds, so it mirrors what the

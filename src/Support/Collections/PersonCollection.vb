@@ -85,7 +85,7 @@ Namespace Support.Collections
 
                 ' params must not be Nothing, because For Each over Nothing throws; an empty
                 ' dictionary adds no parameters.
-                For Each item In params
+                For Each item As KeyValuePair(Of String, Object) In params
                     ' Dates are sent as Date and every other value is converted to String. For
                     ' example, 42 is sent as "42" and True as "True".
                     If TypeOf item.Value Is Date Then
@@ -158,7 +158,7 @@ Namespace Support.Collections
                 dal.Command.CommandType = CommandType.Text
                 dal.Command.CommandText = query.Trim
 
-                For Each item In params
+                For Each item As KeyValuePair(Of String, Object) In params
                     If TypeOf item.Value Is Date Then
                         dal.AddParameter(item.Key, CType(item.Value, Date))
                     Else

@@ -598,18 +598,18 @@ Public NotInheritable Class PersonSearchCollection
                 End If
                 If person.LastName.Trim().Length > 0 Then
                     If exact Then
-                        parameterFromPerson += String.Format("G_person.lastname ='{0}'^", Helper.ReportHelper.EscapeSqlStringValue(person.LastName))
+                        parameterFromPerson += String.Format("G_person.lastname ='{0}'^", ReportHelper.EscapeSqlStringValue(person.LastName))
                     Else
                         Dim lNameSearch As String
                         lNameSearch = (person.LastName & "     ").Substring(0, 5).Trim()
-                        parameterFromPerson += String.Format("G_person.lastname='%{0}%'^", Helper.ReportHelper.EscapeSqlStringValue(lNameSearch))
+                        parameterFromPerson += String.Format("G_person.lastname='%{0}%'^", ReportHelper.EscapeSqlStringValue(lNameSearch))
                     End If
                 End If
                 If person.FirstName.Trim().Length > 0 Then
                     If exact Then
-                        parameterFromPerson += String.Format("G_person.FirstName='{0}'^", Helper.ReportHelper.EscapeSqlStringValue(person.FirstName))
+                        parameterFromPerson += String.Format("G_person.FirstName='{0}'^", ReportHelper.EscapeSqlStringValue(person.FirstName))
                     Else
-                        parameterFromPerson += String.Format("G_person.FirstName='{0}%'^", Helper.ReportHelper.EscapeSqlStringValue(person.FirstName.Substring(0, 1)))
+                        parameterFromPerson += String.Format("G_person.FirstName='{0}%'^", ReportHelper.EscapeSqlStringValue(person.FirstName.Substring(0, 1)))
                     End If
                 End If
                 If parameterFromPerson.Trim().Length > 10 Then

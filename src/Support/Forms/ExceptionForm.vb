@@ -283,7 +283,7 @@ Public NotInheritable Class ExceptionForm
             Else
                 pic1.Image = System.Drawing.SystemIcons.Error.ToBitmap
                 _message = "Zalnevel encountered an unexpected error, review the error message for more information." + _
-                Constants.vbCrLf + vbCrLf + ex.Message
+                vbCrLf + vbCrLf + ex.Message
                 BtnDetails.Visible = True
             End If
         End If
@@ -393,12 +393,12 @@ Public NotInheritable Class ExceptionForm
         'Only the top level exception shows context information
         If Not String.IsNullOrEmpty(context) AndAlso indentLevel = 0 Then
             retVal &= indent & "***** " & context & " *****" & _
-                Constants.vbCrLf & Constants.vbCrLf
+                vbCrLf & vbCrLf
         End If
 
         'Add the exception type
         retVal &= indent & "[" & ex.GetType().ToString() & "]" & _
-            Constants.vbCrLf
+            vbCrLf
 
         'Add the actual message
         retVal &= indent & ex.Message
@@ -407,8 +407,8 @@ Public NotInheritable Class ExceptionForm
         If Not String.IsNullOrEmpty(ex.StackTrace) Then
             ' Every line of the stack trace is re-indented by replacing each CRLF with CRLF plus
             ' the indent.
-            retVal &= Constants.vbCrLf & indent & _
-                ex.StackTrace.Replace(Constants.vbCrLf, Constants.vbCrLf & indent)
+            retVal &= vbCrLf & indent & _
+                ex.StackTrace.Replace(vbCrLf, vbCrLf & indent)
         End If
 
         Return retVal
@@ -434,13 +434,13 @@ Public NotInheritable Class ExceptionForm
 
         Dim inner As Exception = ex.InnerException
         While Not inner Is Nothing
-            retVal &= Constants.vbCrLf
+            retVal &= vbCrLf
             ' The separator is indented with the level before the increment, so it lines up with
             ' the exception above it: 0 spaces after the top level and 5 after the first inner
             ' exception.
             retVal &= New String(" "c, level * ExceptionForm.IndentWidth)
             retVal &= New String("-"c, 100)
-            retVal &= Constants.vbCrLf
+            retVal &= vbCrLf
             level += 1
             ' The context is passed down but ExceptionInfo prints it only at level 0.
             retVal &= ExceptionInfo(inner, context, level)

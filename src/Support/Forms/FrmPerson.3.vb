@@ -42,7 +42,7 @@ Namespace Support.Forms
             Try
                 Using New UI.HourglassHelper
 
-                    SetupFormHelp(Me, False) 'magic is here
+                    FormHelper.SetupFormHelp(Me, False) 'magic is here
 
                     PE_Photo.Properties.NullText = String.Format("No photo{0}{0}Double-click to{0}manage photo", Environment.NewLine)
                     PE_Photo.Properties.AppearanceFocused.BackColor = SkinsHelper.HighlightedItem
@@ -91,7 +91,7 @@ Namespace Support.Forms
                             ctrl.Add(ctr)
                         End If
                     Next
-                    SetupForm(Me.PersonBindingSource, ctrl, AddressOf CheckIsDirty, _btnKey)
+                    FormHelper.SetupForm(Me.PersonBindingSource, ctrl, AddressOf CheckIsDirty, _btnKey)
 
 
                     SetupGrids()
@@ -358,9 +358,9 @@ Namespace Support.Forms
             'Added to teh default click event, not fired on load, only if tabbed to it seems
             RemoveHandler BtnAddressRemove.LostFocus, AddressOf AddressGroup_Unhighlight
             RemoveHandler BtnAddressRemove.MouseLeave, AddressOf AddressGroup_Unhighlight
-            TelmeTia.Support.UI.GridViewHelper.HighlightFocusedRow(GV_Address)
+            Global.TelmeTia.Support.UI.GridViewHelper.HighlightFocusedRow(GV_Address)
             DeleteAddress()
-            TelmeTia.Support.UI.GridViewHelper.UnhighlightFocusedRow(GV_Address)
+            Global.TelmeTia.Support.UI.GridViewHelper.UnhighlightFocusedRow(GV_Address)
             CheckRibbonButtons()
             AddHandler BtnAddressRemove.LostFocus, AddressOf AddressGroup_Unhighlight
             AddHandler BtnAddressRemove.MouseLeave, AddressOf AddressGroup_Unhighlight
@@ -402,9 +402,9 @@ Namespace Support.Forms
             'added to the default click event for look up purposes
             RemoveHandler BtnPhoneRemove.LostFocus, AddressOf PhoneGroup_Unhighlight
             RemoveHandler BtnPhoneRemove.MouseLeave, AddressOf PhoneGroup_Unhighlight
-            TelmeTia.Support.UI.GridViewHelper.HighlightFocusedRow(GV_Phone)
+            Global.TelmeTia.Support.UI.GridViewHelper.HighlightFocusedRow(GV_Phone)
             DeleteTelephone()
-            TelmeTia.Support.UI.GridViewHelper.UnhighlightFocusedRow(GV_Phone)
+            Global.TelmeTia.Support.UI.GridViewHelper.UnhighlightFocusedRow(GV_Phone)
             CheckRibbonButtons()
             AddHandler BtnPhoneRemove.LostFocus, AddressOf PhoneGroup_Unhighlight
             AddHandler BtnPhoneRemove.MouseLeave, AddressOf PhoneGroup_Unhighlight
@@ -647,7 +647,7 @@ Namespace Support.Forms
             If DE_DOB.DateTime = New DateTime(1900, 1, 1) Then
                 LBLAge.Text = ""
             Else
-                LBLAge.Text = TelmeTia.Support.Person.AgeOfPerson(DE_DOB.DateTime, Today, AgeTypeDisplay.Long, False)
+                LBLAge.Text = Global.TelmeTia.Support.Person.AgeOfPerson(DE_DOB.DateTime, Today, AgeTypeDisplay.Long, False)
             End If
         End Sub
 #End Region

@@ -60,7 +60,7 @@ Partial Class FrmPersonQuickView
         '
         'PersonBindingSource
         '
-        Me.PersonBindingSource.DataSource = GetType(TelmeTia.Person)
+        Me.PersonBindingSource.DataSource = GetType(Support.Person)
         '
         'PE_Photo
         '

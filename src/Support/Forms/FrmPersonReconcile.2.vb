@@ -93,7 +93,7 @@ Namespace Support.Forms
             ' Reloads the chosen match by id rather than using the search row, so the reconcile
             ' step works on the stored record.
             Dim r As Int32 = CType(GridView1.GetRow(GridView1.FocusedRowHandle), Person).PersonId
-            _personReconciled = TelmeTia.Support.Person.Load(r, True, True)
+            _personReconciled = Global.TelmeTia.Support.Person.Load(r, True, True)
             If ReconcileDriver() Then
                 Grp_Reconcile.Visible = True
                 Grp_SearchResults.Visible = False

@@ -21,7 +21,7 @@ Namespace Support.Services
             ' The URL is cached in a shared field. Later calls reuse it without reading the
             ' options again.
             If ZalnevelCRMServiceUrl Is Nothing OrElse ZalnevelCRMServiceUrl.Trim().Length = 0 Then
-                ZalnevelCRMServiceUrl = TelmeTia.Support.OptionsDefault.Load_Value_ByDescription("ZalnevelCRMServiceURL")
+                ZalnevelCRMServiceUrl = Global.TelmeTia.Support.OptionsDefault.Load_Value_ByDescription("ZalnevelCRMServiceURL")
                 ' A blank loaded value leaves the field blank, so the next call retries the
                 ' options lookup.
                 If ZalnevelCRMServiceUrl Is Nothing OrElse ZalnevelCRMServiceUrl.Trim().Length = 0 Then

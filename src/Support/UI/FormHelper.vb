@@ -332,7 +332,7 @@ Namespace Support.UI
             Try
                 LaunchHelpLinkInternal(sender)
             Catch ex As Exception
-                TelmeTia.Support.Forms.ExceptionForm.ShowDialog(CType(sender, Form), ex, "GenericHelpButtonClicked", "Error", String.Empty)
+                Global.TelmeTia.Support.Forms.ExceptionForm.ShowDialog(CType(sender, Form), ex, "GenericHelpButtonClicked", "Error", String.Empty)
             Finally
                 ' Cancel is set in Finally, success or failure, so the form never enters the
                 ' default help cursor mode.
@@ -348,7 +348,7 @@ Namespace Support.UI
             Try
                 LaunchHelpLinkInternal(sender)
             Catch ex As Exception
-                TelmeTia.Support.Forms.ExceptionForm.ShowDialog(CType(sender, Form), ex, "GenericHelpRequested", "Error", String.Empty)
+                Global.TelmeTia.Support.Forms.ExceptionForm.ShowDialog(CType(sender, Form), ex, "GenericHelpRequested", "Error", String.Empty)
             Finally
                 ' Handled is set even on failure, which stops the F1 request from reaching parent
                 ' controls.

@@ -151,7 +151,7 @@ Namespace Support.Base.Generics
 			' New items count as changes even when not dirty. This scans every item, so it is used
 			' only when the flag may have to drop.
 			SyncLock Me.Items
-				For Each item In Me.Items
+				For Each item As T In Me.Items
 					If item.IsDirty OrElse item.IsNew Then
 						Return True
 					End If
@@ -180,7 +180,7 @@ Namespace Support.Base.Generics
 			' it.
 			Dim changeList As New List(Of T)
 			SyncLock Me.Items
-				For Each item In Me.Items
+				For Each item As T In Me.Items
 					If item.IsDirty OrElse item.IsNew Then
 						changeList.Add(item)
 					End If
@@ -197,7 +197,7 @@ Namespace Support.Base.Generics
 			' Remove all items flagged as New = true
 			Dim changeList = Me.GetChanges
 			SyncLock changeList
-				For Each item In changeList
+				For Each item As T In changeList
 					If item.IsNew Then
 						' The loop runs over the snapshot from GetChanges, so removing from the
 						' inner list does not disturb it. Removing from Items raises no
@@ -229,11 +229,11 @@ Namespace Support.Base.Generics
 				' its items.
 				Using adoHelper = New SqlDataAccessLayer
 					With adoHelper
-						.CreateConnection(TelmeTia.DatabaseHelper.ConnectionString, existingTransaction)
+						.CreateConnection(DatabaseHelper.ConnectionString, existingTransaction)
 
 						.BeginTransaction()
 
-						For Each item In Me.Items
+						For Each item As T In Me.Items
 							item.Delete(.Transaction)
 						Next
 
@@ -284,11 +284,11 @@ Namespace Support.Base.Generics
 				' commit and the flag reset below are skipped.
 				Using adoHelper = New SqlDataAccessLayer
 					With adoHelper
-						.CreateConnection(TelmeTia.DatabaseHelper.ConnectionString, existingTransaction)
+						.CreateConnection(DatabaseHelper.ConnectionString, existingTransaction)
 
 						.BeginTransaction()
 
-						For Each item In changeList
+						For Each item As T In changeList
 							item.Save(.Transaction)
 						Next
 

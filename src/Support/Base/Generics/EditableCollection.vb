@@ -66,7 +66,7 @@ Namespace Support.Base.Generics
 
 			Dim changeList = GetChanges()
 			SyncLock changeList
-				For Each item In changeList
+				For Each item As T In changeList
 					If item.IsNew Then
 						' The handler is detached before removal so the dropped item can no longer
 						' move the flag. Existing items are reverted to their loaded data instead.

@@ -1,0 +1,15 @@
+' The start: the application framework opens the wait-list main form, which reads its three command-line arguments.
+Namespace My
+    Partial Friend Class MyApplication
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.SaveMySettingsOnExit = True
+            Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.TelmeTia.FrmWaitListSchoolMaintenance
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,30 @@
+#!/usr/bin/env bash
+# Builds everything, starts the stand-ins (SQL Server on MariaDB, the CRM API) and a display, runs all tests under Mono.
+set -uo pipefail
+cd "$(dirname "$0")/.."
+export MONO_IOMAP=all
+dotnet build TelmeTia.sln -nologo -v q 2>&1 | grep -E " error |Build succeeded|FAILED" | sort -u
+[ "${PIPESTATUS[0]}" -eq 0 ] || { echo "0 passed, 1 failed"; exit 1; }
+
+export TELMETIA_TEST_DIR="${TELMETIA_TEST_DIR:-/tmp/telmetia-test}"
+mkdir -p "$TELMETIA_TEST_DIR"
+if [ -z "${DISPLAY:-}" ]; then
+  Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  export DISPLAY=:99
+fi
+bash stubs/SqlServer/start.sh >"$TELMETIA_TEST_DIR/sqlserver-start.log" 2>&1 || { cat "$TELMETIA_TEST_DIR/sqlserver-start.log"; echo "0 passed, 1 failed"; exit 1; }
+cp stubs/CrmApi/data.json "$TELMETIA_TEST_DIR/crm.json"
+mono stubs/CrmApi/bin/Debug/net48/CrmApi.exe 18080 "$TELMETIA_TEST_DIR/crm.json" >"$TELMETIA_TEST_DIR/crm.log" 2>&1 &
+CRM_PID=$!
+trap 'kill $CRM_PID 2>/dev/null' EXIT
+sleep 2
+
+RUNNER=$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe | head -1)
+mono "$RUNNER" tests/bin/Debug/net48/TelmeTia.Tests.dll -parallel none "$@" | tee "$TELMETIA_TEST_DIR/xunit.log"
+STATUS=${PIPESTATUS[0]}
+SUMMARY=$(grep -E "Total: [0-9]+" "$TELMETIA_TEST_DIR/xunit.log" | tail -1)
+TOTAL=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$SUMMARY"); FAILED=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$SUMMARY")
+ERRORS=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$SUMMARY"); SKIPPED=$(sed -E 's/.*Skipped: ([0-9]+).*/\1/' <<<"$SUMMARY")
+if [ -z "$SUMMARY" ]; then echo "0 passed, 1 failed"; exit 1; fi
+echo "$((TOTAL - FAILED - SKIPPED)) passed, $((FAILED + ERRORS)) failed"
+[ "$STATUS" -eq 0 ] && [ "$FAILED" -eq 0 ] && [ "$ERRORS" -eq 0 ]
