@@ -13,8 +13,10 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
 fi
 bash stubs/SqlServer/start.sh >"$TELMETIA_TEST_DIR/sqlserver-start.log" 2>&1 || { cat "$TELMETIA_TEST_DIR/sqlserver-start.log"; echo "0 passed, 1 failed"; exit 1; }
+CRM_PORT="${TELMETIA_CRM_PORT:-18080}"
+sed -i "s#127.0.0.1:[0-9]*/api/v3#127.0.0.1:$CRM_PORT/api/v3#" tests/bin/Debug/net48/TelmeTia.Tests.dll.config
 cp stubs/CrmApi/data.json "$TELMETIA_TEST_DIR/crm.json"
-mono stubs/CrmApi/bin/Debug/net48/CrmApi.exe 18080 "$TELMETIA_TEST_DIR/crm.json" >"$TELMETIA_TEST_DIR/crm.log" 2>&1 &
+mono stubs/CrmApi/bin/Debug/net48/CrmApi.exe "$CRM_PORT" "$TELMETIA_TEST_DIR/crm.json" >"$TELMETIA_TEST_DIR/crm.log" 2>&1 &
 CRM_PID=$!
 trap 'kill $CRM_PID 2>/dev/null' EXIT
 sleep 2

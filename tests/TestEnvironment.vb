@@ -1,0 +1,46 @@
+Imports System.IO
+Imports TelmeTia.Support
+
+''' <summary>
+''' Where the tests find the stand-ins that tests/run.sh starts, and the data they were started with.
+''' </summary>
+Public Module TestEnvironment
+
+    Public Const CrmUserName As String = "director@sunny-days.example"
+    Public Const CrmPassword As String = "Passw0rd!"
+    Public Const SupervisorId As Integer = 1
+    Public Const TeacherId As Integer = 2
+    Public Const SchoolId As Integer = 1
+
+    Public ReadOnly Property ConnectionString As String
+        Get
+            Return String.Format("Data Source=127.0.0.1,{0};Initial Catalog=TelmeTia;User ID=sa;Password=sa",
+                                 If(Environment.GetEnvironmentVariable("TELMETIA_DB_PORT"), "14330"))
+        End Get
+    End Property
+
+    ''' <summary>What the CRM stand-in has kept of the PUTs and POSTs it was sent.</summary>
+    Public ReadOnly Property CrmPostsFile As String
+        Get
+            Return Path.Combine(If(Environment.GetEnvironmentVariable("TELMETIA_TEST_DIR"), "/tmp/telmetia-test"), "crm.json.posts.json")
+        End Get
+    End Property
+
+    ''' <summary>Points the program's classes at the database stand-in, as the main form does at start, for the given user.</summary>
+    Public Sub UseDatabase(Optional ByVal userId As Integer = SupervisorId)
+        DatabaseHelper.ConnectionString = ConnectionString
+        FrmWaitListSchoolMaintenance._userID = userId
+    End Sub
+
+    ''' <summary>One value read with a plain query, to check what the program wrote.</summary>
+    Public Function QueryValue(ByVal sql As String, ParamArray values() As Object) As Object
+        Using connection As New SqlClient.SqlConnection(ConnectionString), command As New SqlClient.SqlCommand(sql, connection)
+            For i As Integer = 0 To values.Length - 1
+                command.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            connection.Open()
+            Return command.ExecuteScalar()
+        End Using
+    End Function
+
+End Module
