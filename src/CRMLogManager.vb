@@ -12,7 +12,7 @@ Public Class CRMLogManager
     ''' This is a relative path, so it resolves against the process's current working directory,
     ''' not the executable's folder.
     ''' </summary>
-    Private Const _LogFilePath = "Extras\TelmeTia\Logs"
+    Private Const _LogFilePath = "Extras/TelmeTia/Logs"
 
     Private ReadOnly _ConnectionString As String
     Private ReadOnly _ZalnevelUserId As Integer
