@@ -67,6 +67,13 @@ Public Class DataLayerTests
         Assert.Equal(1, PersonPhoneNumberCollection.Load(p.PersonId).Count)
     End Sub
 
+    <Fact>
+    Public Sub AgeOfPersonSplitsTheMonthsIntoYearsAndTheMonthsLeft()
+        Assert.Equal("6 Yr - 3 Mo", Person.AgeOfPerson(New Date(2019, 1, 15), New Date(2025, 4, 20), AgeTypeDisplay.Short, False))
+        Assert.Equal("1 Year - 1 Month", Person.AgeOfPerson(New Date(2024, 3, 1), New Date(2025, 4, 1), AgeTypeDisplay.Long, False))
+        Assert.Equal("Unknown", Person.AgeOfPerson(New Date(1900, 1, 1), New Date(2025, 4, 1), AgeTypeDisplay.Short, False))
+    End Sub
+
     ''' <summary>An account of school 1 with a payor (with address and phone) and a child in Toddlers.</summary>
     Private Shared Function NewAccount(lastName As String, accountKey As String) As Account
         Dim payor As Person = NewPerson(lastName)
