@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Net
 Imports Newtonsoft.Json.Linq
 Imports TelmeTia.Support
 Imports TelmeTia.Support.AR
