@@ -14,7 +14,7 @@ if [ -z "${DISPLAY:-}" ]; then
 fi
 bash stubs/SqlServer/start.sh >"$TELMETIA_TEST_DIR/sqlserver-start.log" 2>&1 || { cat "$TELMETIA_TEST_DIR/sqlserver-start.log"; echo "0 passed, 1 failed"; exit 1; }
 CRM_PORT="${TELMETIA_CRM_PORT:-18080}"
-sed -i "s#127.0.0.1:[0-9]*/api/v3#127.0.0.1:$CRM_PORT/api/v3#" tests/bin/Debug/net48/TelmeTia.Tests.dll.config
+sed -i "s#127.0.0.1:[0-9]*/api/v3#127.0.0.1:$CRM_PORT/api/v3#" tests/bin/Debug/net48/TelmeTia.Tests.exe.config
 cp stubs/CrmApi/data.json "$TELMETIA_TEST_DIR/crm.json"
 mono stubs/CrmApi/bin/Debug/net48/CrmApi.exe "$CRM_PORT" "$TELMETIA_TEST_DIR/crm.json" >"$TELMETIA_TEST_DIR/crm.log" 2>&1 &
 CRM_PID=$!
@@ -22,7 +22,7 @@ trap 'kill $CRM_PID 2>/dev/null' EXIT
 sleep 2
 
 RUNNER=$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe | head -1)
-mono "$RUNNER" tests/bin/Debug/net48/TelmeTia.Tests.dll -parallel none "$@" | tee "$TELMETIA_TEST_DIR/xunit.log"
+mono "$RUNNER" tests/bin/Debug/net48/TelmeTia.Tests.exe -parallel none "$@" | tee "$TELMETIA_TEST_DIR/xunit.log"
 STATUS=${PIPESTATUS[0]}
 SUMMARY=$(grep -E "Total: [0-9]+" "$TELMETIA_TEST_DIR/xunit.log" | tail -1)
 TOTAL=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$SUMMARY"); FAILED=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$SUMMARY")

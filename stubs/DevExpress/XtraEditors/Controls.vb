@@ -225,7 +225,7 @@ Namespace DevExpress.XtraEditors
             If _autoSizeMode <> LabelAutoSizeMode.Vertical OrElse Width <= 0 Then Return
             Dim flags As TextFormatFlags = TextFormatFlags.WordBreak
             Dim needed As Size = TextRenderer.MeasureText(Text, Font, New Size(Width - Padding.Horizontal, 0), flags)
-            Height = needed.Height + Padding.Vertical
+            Height = needed.Height + Padding.Vertical + (Height - ClientSize.Height)
         End Sub
 
         Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)

@@ -128,8 +128,8 @@ Namespace DevExpress.XtraRichEdit
 
     ''' <summary>
     ''' A rich text box. HtmlText set to HTML shows it as readable text: tags are dropped, line breaks come from
-    ''' br, p, div, li, headings and table rows, cells are separated by tabs, entities are decoded. HtmlText reads
-    ''' back the HTML set, unless the text was changed since.
+    ''' br (also </br>), p, div, li, headings and table rows, cells are separated by tabs, entities are decoded
+    ''' (&nbsp also without its ;). HtmlText reads back the HTML set, unless the text was changed since.
     ''' </summary>
     Public Class RichEditControl
         Inherits RichTextBox
@@ -178,10 +178,11 @@ Namespace DevExpress.XtraRichEdit
             Dim s As String = Regex.Replace(html, "<(head|style|script)[^>]*>.*?</\1\s*>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             s = Regex.Replace(s, "<!--.*?-->", "", RegexOptions.Singleline)
             s = Regex.Replace(s, "\s+", " ")
-            s = Regex.Replace(s, "<br\s*/?>", vbLf, RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "</?br\s*/?>", vbLf, RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "</?(p|div|tr|li|h[1-6]|table|ul|ol)(\s[^>]*)?>", vbLf, RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "</t[dh]\s*>", vbTab, RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "<[^>]*>", "")
+            s = Regex.Replace(s, "&nbsp(?!;)", "&nbsp;", RegexOptions.IgnoreCase)
             s = System.Net.WebUtility.HtmlDecode(s)
             Dim lines As New List(Of String)
             For Each line As String In s.Split(ControlChars.Lf)
