@@ -190,8 +190,8 @@ Public Module Program
 #Region "Data"
 
     ''' <summary>
-    ''' The families of one organization that are still pending: completed families are left
-    ''' out, and so are completed children of the families that remain.
+    ''' The families of one organization that are still pending: completed children are left
+    ''' out, and so are completed families that have no other children left.
     ''' </summary>
     Private Function PendingFamilies(orgId As String) As JArray
         Dim result As New JArray()
@@ -204,18 +204,19 @@ Public Module Program
         For Each family As JToken In families
             Dim familyId As String = CStr(family("id"))
 
-            If Not _CompletedFamilies.ContainsKey(familyId) Then
-                Dim copy As JToken = family.DeepClone()
-                Dim children As JArray = TryCast(copy("children"), JArray)
+            Dim copy As JToken = family.DeepClone()
+            Dim children As JArray = TryCast(copy("children"), JArray)
 
-                If children IsNot Nothing Then
-                    For Each child As JToken In children.ToList()
-                        If _CompletedChildren.ContainsKey(familyId & "/" & CStr(child("id"))) Then
-                            child.Remove()
-                        End If
-                    Next
-                End If
+            If children IsNot Nothing Then
+                For Each child As JToken In children.ToList()
+                    If _CompletedChildren.ContainsKey(familyId & "/" & CStr(child("id"))) Then
+                        child.Remove()
+                    End If
+                Next
+            End If
 
+            ' A family whose guardian was exported stays pending while some of its children are not.
+            If Not _CompletedFamilies.ContainsKey(familyId) OrElse (children IsNot Nothing AndAlso children.Count > 0) Then
                 result.Add(copy)
             End If
         Next

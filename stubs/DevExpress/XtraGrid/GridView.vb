@@ -1149,6 +1149,12 @@ Namespace DevExpress.XtraGrid.Views.Grid
             If column IsNot Nothing AndAlso column.ColumnEdit IsNot Nothing AndAlso IsValidRowHandle(rowIndex) Then column.ColumnEdit.RaiseDoubleClick(Grid)
         End Sub
 
+        ''' <summary>True when the cell's editor handles DoubleClick: it then takes the double-click, and the GridControl does not see it.</summary>
+        Friend Function EditorTakesDoubleClick(ByVal rowIndex As Integer, ByVal columnIndex As Integer) As Boolean
+            Dim column As GridColumn = ShownColumn(columnIndex)
+            Return column IsNot Nothing AndAlso column.ColumnEdit IsNot Nothing AndAlso IsValidRowHandle(rowIndex) AndAlso column.ColumnEdit.HandlesDoubleClick
+        End Function
+
         ''' <summary>Moves to the next (or previous) focusable column, wrapping to the next row; past the last cell the focus leaves the grid.</summary>
         Private Sub MoveToNextCell(ByVal forward As Boolean)
             CloseEditor()

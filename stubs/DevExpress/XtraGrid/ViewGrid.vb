@@ -147,8 +147,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Tell(2, e)
         End Sub
 
+        ''' <summary>A double-click on a cell whose editor handles it stays with that editor, as an in-place editor takes it.</summary>
         Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
             MyBase.OnMouseDoubleClick(e)
+            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+            If hit.Type = DataGridViewHitTestType.Cell AndAlso _view.EditorTakesDoubleClick(hit.RowIndex, hit.ColumnIndex) Then Return
             Tell(3, e)
         End Sub
 

@@ -125,6 +125,13 @@ Namespace DevExpress.XtraEditors.Repository
             If _origin IsNot Nothing Then _origin.RaiseEditValueChanging(sender, e)
         End Sub
 
+        ''' <summary>True when DoubleClick has handlers on this item or on the item it was copied from.</summary>
+        Friend ReadOnly Property HandlesDoubleClick As Boolean
+            Get
+                Return DoubleClickEvent IsNot Nothing OrElse (_origin IsNot Nothing AndAlso _origin.HandlesDoubleClick)
+            End Get
+        End Property
+
         Friend Sub RaiseDoubleClick(ByVal sender As Object)
             RaiseEvent DoubleClick(sender, EventArgs.Empty)
             If _origin IsNot Nothing Then _origin.RaiseDoubleClick(sender)
