@@ -1,4 +1,4 @@
-' Stand-in for the DevExpress splash screen manager (DevExpress.XtraSplashScreen): shows a wait form of a given type non-modally over its owner form.
+' Stand-in for the DevExpress splash screen manager (DevExpress.XtraSplashScreen): shows a wait form of a given type over its owner form, on its own thread.
 Namespace DevExpress.XtraSplashScreen
 
     ''' <summary>
@@ -25,44 +25,58 @@ Namespace DevExpress.XtraSplashScreen
             End Get
         End Property
 
+        ''' <summary>Shows the wait form on a thread of its own, as DevExpress does, so it keeps painting while the caller's UI thread is busy.</summary>
         Public Sub ShowWaitForm()
             If IsSplashFormVisible Then Throw New InvalidOperationException("The wait form is already shown.")
-            _form = CType(Activator.CreateInstance(_formType), Form)
-            If _owner IsNot Nothing AndAlso _owner.Visible Then
-                _form.StartPosition = FormStartPosition.CenterParent
-                _form.Show(_owner)
-            Else
-                _form.Show()
-            End If
-            _form.Refresh()
+            Dim ownerBounds As Rectangle = If(_owner IsNot Nothing AndAlso _owner.Visible, _owner.Bounds, Rectangle.Empty)
+            Dim shown As New Threading.ManualResetEvent(False)
+            Dim formThread As New Threading.Thread(
+                Sub()
+                    Dim waitForm As Form = CType(Activator.CreateInstance(_formType), Form)
+                    If Not ownerBounds.IsEmpty Then
+                        waitForm.StartPosition = FormStartPosition.Manual
+                        waitForm.Location = New Point(ownerBounds.X + (ownerBounds.Width - waitForm.Width) \ 2, ownerBounds.Y + (ownerBounds.Height - waitForm.Height) \ 2)
+                    End If
+                    AddHandler waitForm.Shown, Sub() shown.Set()
+                    _form = waitForm
+                    Application.Run(waitForm)
+                End Sub) With {.IsBackground = True}
+            formThread.SetApartmentState(Threading.ApartmentState.STA)
+            formThread.Start()
+            shown.WaitOne(10000)
         End Sub
 
         Public Sub SetWaitFormDescription(ByVal description As String)
             If Not IsSplashFormVisible Then Return
-            Dim setter As Reflection.MethodInfo = _form.GetType().GetMethod("SetDescription", New Type() {GetType(String)})
-            If setter IsNot Nothing Then
-                setter.Invoke(_form, New Object() {description})
-            Else
-                _form.Text = description
-            End If
-            _form.Refresh()
+            Dim waitForm As Form = _form
+            Dim setter As Reflection.MethodInfo = waitForm.GetType().GetMethod("SetDescription", New Type() {GetType(String)})
+            waitForm.Invoke(New MethodInvoker(
+                Sub()
+                    If setter IsNot Nothing Then
+                        setter.Invoke(waitForm, New Object() {description})
+                    Else
+                        waitForm.Text = description
+                    End If
+                    waitForm.Refresh()
+                End Sub))
         End Sub
 
-        ''' <summary>Repaints the wait form now (the caller may be keeping the UI thread busy).</summary>
+        ''' <summary>Repaints the wait form now.</summary>
         Public Sub Invalidate()
-            If IsSplashFormVisible Then _form.Refresh()
+            If IsSplashFormVisible Then _form.Invoke(New MethodInvoker(AddressOf _form.Refresh))
         End Sub
 
         Public Sub CloseWaitForm()
             If _form Is Nothing Then Return
-            _form.Close()
-            _form.Dispose()
+            Dim waitForm As Form = _form
             _form = Nothing
+            ' Closing the form ends its thread's message loop, which disposes it.
+            If Not waitForm.IsDisposed Then waitForm.Invoke(New MethodInvoker(AddressOf waitForm.Close))
             If _owner IsNot Nothing AndAlso Not _owner.IsDisposed AndAlso _owner.Visible Then _owner.Activate()
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing AndAlso _form IsNot Nothing Then _form.Dispose()
+            If disposing AndAlso _form IsNot Nothing AndAlso Not _form.IsDisposed Then _form.Invoke(New MethodInvoker(AddressOf _form.Close))
             MyBase.Dispose(disposing)
         End Sub
     End Class
