@@ -265,9 +265,11 @@ Public Class SyncExportTests
                             unlockSent = True
                             CallPrivate(form, "WndProc", Message.Create(handle, 34640, IntPtr.Zero, IntPtr.Zero))
                         Else
-                            ' The unlock message left the splash open: it is closed here so the test can fail.
-                            Application.OpenForms.OfType(Of LockScreenHelper.LockSplash)().ToList().ForEach(Sub(f) f.Close())
-                            closedByTest = True
+                            ' A splash that the unlock message left open is closed here, so that the test fails instead of waiting.
+                            For Each splash As Form In Application.OpenForms.OfType(Of LockScreenHelper.LockSplash)().ToList()
+                                closedByTest = True
+                                splash.Close()
+                            Next
                         End If
                     End Sub
                 timer.Start()
