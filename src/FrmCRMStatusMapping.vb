@@ -167,9 +167,9 @@ Public Class FrmCRMStatusMapping
 
     Private Sub DisplayCurrentMappingCount()
         Dim AllCount As Integer = _crmStatusMappingList.Count()
-        ' A row counts as mapped only when both ids are positive, so a row whose reason stays -1
-        ' is counted as unmapped. For example, 10 rows with 7 fully set display "7 of 10".
-        Dim MappedCount As Integer = (From x As CRMStatusMappingItem In _crmStatusMappingList Where x.CRMStatusId > 0 AndAlso x.CRMReasonId > 0).Count()
+        ' A row counts as mapped once it has a CRM status; the reason is optional, since some
+        ' statuses have none. For example, 10 rows with 7 statuses set display "7 of 10".
+        Dim MappedCount As Integer = (From x As CRMStatusMappingItem In _crmStatusMappingList Where x.CRMStatusId > 0).Count()
         lblMappingCount.Text = $"Enrollment Status(es) {MappedCount} of {AllCount} are mapped."
     End Sub
 
@@ -295,12 +295,7 @@ Public Class FrmCRMStatusMapping
                     If CRMService.Authenticated Then
                         Dim hasReasons As Boolean = CRMService.EnrollmentStatusHasReasons(CurrentStatusId)
                         If hasReasons = False Then
-                            Dim updatedItem As CRMStatusMappingItem = _crmStatusMappingList.FindItemByPrimaryKey(CurrentItemPrimaryKey)
-                            If updatedItem IsNot Nothing Then
-                                updatedItem.CRMReasonId = -1
-                            End If
-
-                            'Update grid display
+                            ' Cleared through the grid, on the focused row, so the row's edit records the change
                             GridView1.SetRowCellValue(GridView1.FocusedRowHandle, "CRMReasonId", -1)
                             GridView1.SetRowCellValue(GridView1.FocusedRowHandle, "IsDirty", True)
                             BtnSave.Enabled = True
@@ -341,12 +336,7 @@ Public Class FrmCRMStatusMapping
                     If CRMService.Authenticated Then
                         Dim hasReasons As Boolean = CRMService.EnrollmentStatusHasReasons(CurrentStatusId)
                         If hasReasons = False Then
-                            Dim updatedItem As CRMStatusMappingItem = _crmStatusMappingList.FindItemByPrimaryKey(CurrentItemPrimaryKey)
-                            If updatedItem IsNot Nothing Then
-                                updatedItem.CRMReasonId = -1
-                            End If
-
-                            'Update grid display
+                            ' Cleared through the grid, on the focused row, so the row's edit records the change
                             GridView1.SetRowCellValue(GridView1.FocusedRowHandle, "CRMReasonId", -1)
                             GridView1.SetRowCellValue(GridView1.FocusedRowHandle, "IsDirty", True)
                             BtnSave.Enabled = True

@@ -202,14 +202,16 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Return If(h < 0, GridControl.InvalidRowHandle, h)
         End Function
 
-        ''' <summary>Sets a field of a row (through the column of that field, if any) and raises CellValueChanged.</summary>
+        ''' <summary>Sets a field of a row (through the column of that field, if any) and raises CellValueChanged; an editor open on that cell takes the new value, so closing it does not post the old one back.</summary>
         Public Sub SetRowCellValue(ByVal rowHandle As Integer, ByVal fieldName As String, ByVal value As Object)
             Dim column As GridColumn = Columns(fieldName)
             If column Is Nothing Then
                 column = New GridColumn()
                 column.FieldName = fieldName
             End If
-            SetCellValue(rowHandle, column, value)
+            If SetCellValue(rowHandle, column, value) AndAlso _editor IsNot Nothing AndAlso rowHandle = _focusedRow AndAlso column Is _editorColumn Then
+                _editor.Properties.SetInitialValue(_editor, GetCellValue(rowHandle, column))
+            End If
         End Sub
 
         Public Sub DeleteRow(ByVal rowHandle As Integer)
