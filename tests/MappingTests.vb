@@ -5,7 +5,7 @@ Imports TelmeTia.Support.TelmeTia
 Imports TelmeTia.Support.TelmeTia.Collections
 
 ''' <summary>
-''' J7 (FrmCRMLocationMapping) and J8 (FrmCRMStatusMapping). Schools 71-74 and enrollment statuses 9801-9802 are
+''' J7 (FrmCRMLocationMapping) and J8 (FrmCRMStatusMapping). Schools 71-74 and enrollment statuses 9801-9804 are
 ''' this file's own rows; the shared mappings and the sync choice are put back as they were.
 ''' </summary>
 Public Class MappingTests
