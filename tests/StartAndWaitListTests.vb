@@ -137,12 +137,12 @@ Public Class StartAndWaitListTests
     <Fact>
     Public Sub ConversionLeavesOutWithdrawnAndFlagsImportedChildrenAndMissingNames()
         UseDatabase()
-        ExternalSystemMapping.UpdatePersonAsEnrolled(SchoolId, ExternalSystemMapping.PersonMappingKey, 1, "99101")
-        ExternalSystemMapping.UpdatePersonAsEnrolled(SchoolId + 1, ExternalSystemMapping.PersonMappingKey, 1, "99102")
+        ExternalSystemMapping.UpdatePersonAsEnrolled(SchoolId, ExternalSystemMapping.PersonMappingKey, 1, "88101")
+        ExternalSystemMapping.UpdatePersonAsEnrolled(SchoolId + 1, ExternalSystemMapping.PersonMappingKey, 1, "88102")
         Try
             ExternalSystemMapping.PersonsAlreadyImportedList = ExternalSystemMapping.GetPersonsAlreadyEnrolled(SchoolId, ExternalSystemMapping.PersonMappingKey)
         Finally
-            QueryValue("DELETE FROM G_ExternalSystemKey WHERE ExternalSystemKeyVal IN (@p0, @p1)", "99101", "99102")
+            QueryValue("DELETE FROM G_ExternalSystemKey WHERE ExternalSystemKeyVal IN (@p0, @p1)", "88101", "88102")
         End Try
         Dim form As FrmWaitListSchoolMaintenance = CType(FormatterServices.GetUninitializedObject(GetType(FrmWaitListSchoolMaintenance)), FrmWaitListSchoolMaintenance)
         GC.SuppressFinalize(form)
@@ -154,10 +154,10 @@ Public Class StartAndWaitListTests
         Dim convert = Function(crmFamilies As List(Of CRMPendingExport)) CType(GetType(FrmWaitListSchoolMaintenance).GetMethod("ConvertToFamilyDataSet", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {crmFamilies, Nothing, 2}), DataSet).
             Tables("Child").Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r("ChildID"), r("FullName"), r("IsAlreadyImported"), r("IsMissingNameData")))
 
-        Assert.Equal({"99101|Gray, Unknown|1|1", "99102|Unknown, Bo|0|1"}, convert(families({
-            child(99101, "", "Gray", "Waitlist") & "," & child(99103, "Tom", "Gray", "Withdrawn"),
+        Assert.Equal({"88101|Gray, Unknown|1|1", "88102|Unknown, Bo|0|1"}, convert(families({
+            child(88101, "", "Gray", "Waitlist") & "," & child(88103, "Tom", "Gray", "Withdrawn"),
             child(99104, "Ann", "Hill", "Withdrawn"),
-            child(99102, "Bo", "", "Waitlist")})))
+            child(88102, "Bo", "", "Waitlist")})))
         Assert.True(form.lblMissingData.Visible)
         Assert.Equal({"99105|Hill, Cy|0|0"}, convert(families({child(99105, "Cy", "Hill", "Waitlist")})))
         Assert.False(form.lblMissingData.Visible)
