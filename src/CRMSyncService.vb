@@ -1467,7 +1467,7 @@ Public Class CRMSyncService
 
             itemCount += statusPage.Count
 
-            Dim offSet As Integer = itemCount + 1
+            Dim offSet As Integer = itemCount
 
             If offSet >= total Then
                 Exit Do
@@ -1576,7 +1576,7 @@ Public Class CRMSyncService
 
             itemCount += statusReasonPage.Count
 
-            Dim offSet As Integer = itemCount + 1
+            Dim offSet As Integer = itemCount
 
             If offSet >= total Then
                 Exit Do
