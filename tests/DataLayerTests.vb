@@ -147,10 +147,7 @@ Public Class DataLayerTests
     End Sub
 
     Private Shared Function NewService() As CRMSyncService
-        ' Mono's settings provider does not read the test assembly's config file, so the CRM
-        ' stand-in's address is given to the program's settings here.
-        Global.TelmeTia.My.MySettings.Default("CrmDataSyncApiBaseUrl") = String.Format("http://127.0.0.1:{0}/api/v3",
-            If(Environment.GetEnvironmentVariable("TELMETIA_CRM_PORT"), "18080"))
+        UseDatabase()
         Return New CRMSyncService(ConnectionString, SupervisorId, CrmUserName, CrmPassword)
     End Function
 

@@ -218,8 +218,6 @@ Public Class MappingTests
     ''' <summary>The supervisor's database and stored CRM login, as the main form leaves them before it opens a mapping screen.</summary>
     Private Shared Sub Prepare()
         UseDatabase(SupervisorId)
-        ' Mono's settings provider does not read the test assembly's config, so the CRM stand-in's address is set here.
-        Global.TelmeTia.My.MySettings.Default("CrmDataSyncApiBaseUrl") = String.Format("http://127.0.0.1:{0}/api/v3", If(Environment.GetEnvironmentVariable("TELMETIA_CRM_PORT"), "18080"))
         Dim credentials As New CRMCredentialManager()
         If Not credentials.HasValues() Then
             credentials.UserName = CrmUserName

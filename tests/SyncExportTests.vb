@@ -39,12 +39,10 @@ Public Class SyncExportTests
     End Function
 
     ''' <summary>
-    ''' The CRM stand-in for the program's classes, signed in with credentials stored for SyncUserId. Under Mono the settings
-    ''' provider does not read the tests' config file, so the base URL is set here.
+    ''' The CRM stand-in for the program's classes, signed in with credentials stored for SyncUserId.
     ''' </summary>
     Private Shared Sub UseCrm()
         UseDatabase(SyncUserId)
-        TelmeTia.My.MySettings.Default("CrmDataSyncApiBaseUrl") = String.Format("http://127.0.0.1:{0}/api/v3", If(Environment.GetEnvironmentVariable("TELMETIA_CRM_PORT"), "18080"))
         Dim credentials As New CRMCredentialManager()
         If credentials.HasValues() Then Return
         credentials.UserName = CrmUserName

@@ -26,10 +26,12 @@ Public Module TestEnvironment
         End Get
     End Property
 
-    ''' <summary>Points the program's classes at the database stand-in, as the main form does at start, for the given user.</summary>
+    ''' <summary>Points the program's classes at the database stand-in, as the main form does at start, for the given user, and at the CRM stand-in.</summary>
     Public Sub UseDatabase(Optional ByVal userId As Integer = SupervisorId)
         DatabaseHelper.ConnectionString = ConnectionString
         FrmWaitListSchoolMaintenance._userID = userId
+        ' Mono's settings provider does not read the tests' config file, so the CRM stand-in's address is set here.
+        Global.TelmeTia.My.MySettings.Default("CrmDataSyncApiBaseUrl") = String.Format("http://127.0.0.1:{0}/api/v3", If(Environment.GetEnvironmentVariable("TELMETIA_CRM_PORT"), "18080"))
     End Sub
 
     ''' <summary>One value read with a plain query, to check what the program wrote.</summary>
