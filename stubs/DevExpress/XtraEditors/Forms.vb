@@ -1,4 +1,4 @@
-' Stand-in for the DevExpress forms: XtraForm (a Form with look-and-feel, appearance and icon options) and XtraMessageBox (MessageBox.Show with the same arguments).
+' Stand-in for the DevExpress forms: XtraForm (a Form with look-and-feel, appearance and icon options; F1 asks it for help) and XtraMessageBox (MessageBox.Show with the same arguments).
 Imports DevExpress.LookAndFeel
 Imports DevExpress.Utils
 
@@ -53,6 +53,16 @@ Namespace DevExpress.XtraEditors
         Private Sub AppearanceChanged(ByVal sender As Object, ByVal e As EventArgs)
             _appearance.ApplyTo(Me)
         End Sub
+
+        ''' <summary>F1 asks the form for help (HelpRequested), as Windows does; Mono's forms do not.</summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If keyData = Keys.F1 Then
+                Dim hlpevent As New HelpEventArgs(Control.MousePosition)
+                OnHelpRequested(hlpevent)
+                If hlpevent.Handled Then Return True
+            End If
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
     End Class
 
     ''' <summary>Message boxes: each Show is MessageBox.Show with the same owner, text, caption, buttons, icon and default button.</summary>
