@@ -16,7 +16,6 @@ Public Class LoginAndDialogTests
     <Fact>
     Public Sub LoginPromptStoresTheCredentialsThatAreReadBackAndAcceptedByTheCrm()
         UseDatabase(31)
-        UseCrmStandIn()
         Try
             ' A row left from an earlier login of this user, which the new login clears.
             QueryValue("INSERT INTO G_ExtrasData (ExtraID, RecordType, SchoolID, KeyValue, Data1, Data2) VALUES (60, 2, 0, '31', 'stale', '')")
@@ -37,7 +36,6 @@ Public Class LoginAndDialogTests
     <Fact>
     Public Sub ThreeRefusedLoginsOrACancelEndThePromptWithNothingStored()
         UseDatabase(32)
-        UseCrmStandIn()
         Try
             Dim shown As Integer = 0
             Assert.False(RunWithDialogs(Function() CBool(Invoke(NewMainForm(), "PromptForCredentials")),
@@ -206,11 +204,6 @@ Public Class LoginAndDialogTests
             Return body()
         End Using
     End Function
-
-    ''' <summary>Mono gives the program's settings no values from the test runner's config: the CRM stand-in's address is set here.</summary>
-    Private Shared Sub UseCrmStandIn()
-        Global.TelmeTia.My.MySettings.Default("CrmDataSyncApiBaseUrl") = String.Format("http://127.0.0.1:{0}/api/v3", If(Environment.GetEnvironmentVariable("TELMETIA_CRM_PORT"), "18080"))
-    End Sub
 
     ''' <summary>The main form as its designer builds it: its constructor would read the test runner's command line.</summary>
     Private Shared Function NewMainForm() As FrmWaitListSchoolMaintenance
