@@ -858,7 +858,7 @@ Namespace Support
 							' Whole years and leftover months. For 75 months this is 6 years and
 							' 75 - 72 = 3 months, shown as "6 Yr - 3 Mo" in the short form.
 							Dim ageInYears As Long = monthsOld \ 12
-							Dim remainingAgeInMonths As Long = monthsOld - monthsOld \ 12 * 12
+							Dim remainingAgeInMonths As Long = monthsOld - (monthsOld \ 12) * 12
 
 							' * do the plurals
 							If ageType = AgeTypeDisplay.Long Then

@@ -74,6 +74,8 @@ Namespace DevExpress.XtraEditors
                 Return Combo.SelectedIndex
             End Get
             Set(value As Integer)
+                ' Items added inside Properties.BeginUpdate/EndUpdate can already be selected.
+                If Combo.Items.Count <> Properties.Items.Count Then ApplyProperties()
                 Combo.SelectedIndex = value
             End Set
         End Property
