@@ -167,9 +167,7 @@ Public Class PersonScreenTests
                                   frm.BtnSave.PerformClick()
                               End Sub)
             d.On("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.OK)
-            d.On("FrmPerson", Sub(f)
-                                  frm.BtnExit.PerformClick()
-                              End Sub)
+            d.On("FrmPerson", Sub(f) Run(frm, "ProcessDialogKey", Keys.Escape))   ' Esc exits, asking about the changes
             d.On("ExitForm", Sub(f) f.DialogResult = DialogResult.No)
             frm.ShowDialog()
             Assert.Equal({"FrmPerson: Person Information", "MessageBoxForm: The last name is required for this person. Please Correct.",

@@ -1278,6 +1278,7 @@ Partial Class FrmPerson
         Me.Appearance.Options.UseFont = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.BtnEscape
         Me.ClientSize = New System.Drawing.Size(794, 538)
         Me.Controls.Add(Me.BtnEscape)
         Me.Controls.Add(Me.Grp_StartPage)
