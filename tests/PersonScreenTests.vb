@@ -396,4 +396,29 @@ Public Class PersonScreenTests
         End Using
     End Sub
 
+    ''' <summary>Map It builds the map engine's URL of the school's option (Bing) and hands it to the opener, here a script at that path.</summary>
+    <Fact>
+    Public Sub MapItHandsTheSchoolsMapUrlToTheOpener()
+        Dim school As School = Start()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "telmetia-map-" & Guid.NewGuid().ToString("N"))
+        Dim opened As String = IO.Path.Combine(folder, "opened.txt")
+        Dim opener As String = IO.Path.Combine(folder, "http:", "www.bing.com", "maps", "?v=2&where1=12+Main+St,Springfield,IL&o1=12+Main+St&o2=Springfield&o3=IL")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(opener))
+        IO.File.WriteAllText(opener, "#!/bin/sh" & vbLf & "echo ""$0"" > """ & opened & """" & vbLf)
+        Process.Start(New ProcessStartInfo("chmod", "+x """ & opener & """") With {.UseShellExecute = False}).WaitForExit()
+        Dim workingFolder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = folder
+        Try
+            FrmPersonAddress.MapAddress("12 Main St", "", "Springfield", "IL", "", school)
+        Finally
+            Environment.CurrentDirectory = workingFolder
+        End Try
+        For attempt As Integer = 1 To 50
+            If IO.File.Exists(opened) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(folder & "/http://www.bing.com/maps/?v=2&where1=12+Main+St,Springfield,IL&o1=12+Main+St&o2=Springfield&o3=IL", IO.File.ReadAllText(opened).Trim())
+        IO.Directory.Delete(folder, True)
+    End Sub
+
 End Class
