@@ -19,7 +19,7 @@ cp stubs/CrmApi/data.json "$TELMETIA_TEST_DIR/crm.json"
 mono stubs/CrmApi/bin/Debug/net48/CrmApi.exe "$CRM_PORT" "$TELMETIA_TEST_DIR/crm.json" >"$TELMETIA_TEST_DIR/crm.log" 2>&1 &
 CRM_PID=$!
 trap 'kill $CRM_PID 2>/dev/null' EXIT
-sleep 2
+for i in $(seq 1 60); do (exec 3<>"/dev/tcp/127.0.0.1/$CRM_PORT") 2>/dev/null && break; sleep 0.5; done
 
 RUNNER=$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe | head -1)
 mono "$RUNNER" tests/bin/Debug/net48/TelmeTia.Tests.exe -parallel none "$@" | tee "$TELMETIA_TEST_DIR/xunit.log"
