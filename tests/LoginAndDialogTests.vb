@@ -20,7 +20,7 @@ Public Class LoginAndDialogTests
             ' A row left from an earlier login of this user, which the new login clears.
             QueryValue("INSERT INTO G_ExtrasData (ExtraID, RecordType, SchoolID, KeyValue, Data1, Data2) VALUES (60, 2, 0, '31', 'stale', '')")
             Dim shown As Integer = 0
-            Dim accepted As Boolean = RunWithDialogs(Function() CBool(Invoke(NewMainForm(), "PromptForCredentials")),
+            Dim accepted As Boolean = RunWithDialogs(Function() CBool(CallMember(NewMainForm(), "PromptForCredentials")),
                 Sub(dialog) shown += Login(dialog, CrmUserName, CrmPassword))
 
             Assert.True(accepted)
@@ -38,12 +38,12 @@ Public Class LoginAndDialogTests
         UseDatabase(32)
         Try
             Dim shown As Integer = 0
-            Assert.False(RunWithDialogs(Function() CBool(Invoke(NewMainForm(), "PromptForCredentials")),
+            Assert.False(RunWithDialogs(Function() CBool(CallMember(NewMainForm(), "PromptForCredentials")),
                 Sub(dialog) shown += Login(dialog, CrmUserName, "Wrong-1")))
             Assert.Equal(3, shown)
 
             shown = 0
-            Assert.False(RunWithDialogs(Function() CBool(Invoke(NewMainForm(), "PromptForCredentials")),
+            Assert.False(RunWithDialogs(Function() CBool(CallMember(NewMainForm(), "PromptForCredentials")),
                 Sub(dialog) shown += Login(dialog, Nothing, Nothing)))
             Assert.Equal(1, shown)
             Assert.Equal(0, CInt(QueryValue("SELECT COUNT(*) FROM G_ExtrasData WHERE ExtraID = 60 AND KeyValue = '32'")))
@@ -103,7 +103,7 @@ Public Class LoginAndDialogTests
                 FormHelper.SetupFormHelp(main, True)
                 FormHelper.SetupFormHelp(enrollment, False)
                 For Each screen As Form In {main, enrollment}
-                    RunWithDialogs(Function() Invoke(screen, "OnHelpRequested", New HelpEventArgs(Drawing.Point.Empty)), Sub(dialog) dialog.Close())
+                    RunWithDialogs(Function() CallMember(screen, "OnHelpRequested", New HelpEventArgs(Drawing.Point.Empty)), Sub(dialog) dialog.Close())
                 Next
             End Using
         Finally
@@ -209,12 +209,8 @@ Public Class LoginAndDialogTests
     Private Shared Function NewMainForm() As FrmWaitListSchoolMaintenance
         Dim main As Object = FormatterServices.GetUninitializedObject(GetType(FrmWaitListSchoolMaintenance))
         GetType(XtraForm).GetConstructor(Type.EmptyTypes).Invoke(main, Nothing)
-        Invoke(main, "InitializeComponent")
+        CallMember(main, "InitializeComponent")
         Return CType(main, FrmWaitListSchoolMaintenance)
-    End Function
-
-    Private Shared Function Invoke(ByVal target As Object, ByVal method As String, ParamArray args() As Object) As Object
-        Return target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(target, args)
     End Function
 
 End Class

@@ -20,7 +20,7 @@ Public Class MappingTests
         Dim before As List(Of Object()) = SchoolMappings()
         Try
             Using form As FrmCRMLocationMapping = OpenLocationMapping()
-                Dim shown As String = WithDialogsClosed(Sub() Run(form, "BtnDownLoadCRMLocations_Click", form, EventArgs.Empty))
+                Dim shown As String = WithDialogsClosed(Sub() CallMember(form, "BtnDownLoadCRMLocations_Click", form, EventArgs.Empty))
                 Assert.Equal("TelmeTia Locations;", shown)
                 Assert.Equal("Birch Road Center", QueryValue("SELECT CRMLocationName FROM CRM_Locations WHERE CRMLocationsID = @p0", "601"))
                 Dim list As CRMMappingCollections = CType(form.GridControl1.DataSource, CRMMappingCollections)
@@ -37,7 +37,7 @@ Public Class MappingTests
                 form.GridView1.CloseEditor()
                 Assert.True(form.BtnSave.Enabled)
 
-                Run(form, "BtnSave_Click", form, EventArgs.Empty)
+                CallMember(form, "BtnSave_Click", form, EventArgs.Empty)
                 Assert.True(form.IsChanged)
                 Assert.False(form.BtnSave.Enabled)
             End Using
@@ -74,12 +74,12 @@ Public Class MappingTests
                 list.Add(school)
             Next
             SetField(form, "_crmMappingList", list)
-            Run(form, "AutoMapSchools")
+            CallMember(form, "AutoMapSchools")
             Assert.Equal({"", "999"}, list.Select(Function(m) m.CRMLocationId))
             Assert.False(form.BtnSave.Enabled)
 
             list.Add(New CRMSchoolMappingItem With {.SchoolId = 1})
-            Run(form, "AutoMapSchools")
+            CallMember(form, "AutoMapSchools")
             Assert.Equal({"", "999", "502"}, list.Select(Function(m) m.CRMLocationId))
             Assert.True(form.BtnSave.Enabled)
         End Using
@@ -128,7 +128,7 @@ Public Class MappingTests
                 form.GridView1.CloseEditor()
                 form.chkUseOldSync.Checked = Not oldSync
                 Assert.True(form.BtnSave.Enabled)
-                Run(form, "BtnSave_Click", form, EventArgs.Empty)
+                CallMember(form, "BtnSave_Click", form, EventArgs.Empty)
                 Assert.False(form.BtnSave.Enabled)
                 Assert.True(form.IsChanged)
             End Using
@@ -161,7 +161,7 @@ Public Class MappingTests
                 Assert.Equal(-1, CInt(form.GridView1.ActiveEditor.EditValue))
                 form.GridView1.CloseEditor()
                 Assert.True(form.BtnSave.Enabled)
-                Run(form, "BtnSave_Click", form, EventArgs.Empty)
+                CallMember(form, "BtnSave_Click", form, EventArgs.Empty)
             End Using
             Assert.Equal(-1, CInt(QueryValue("SELECT CRMReasonId FROM CRM_StatusMapping WHERE EnrollmentStatusTID = @p0", 9803)))
             Assert.Equal(1, CInt(QueryValue("SELECT COUNT(*) FROM CRM_StatusMapping WHERE EnrollmentStatusTID = @p0", 9803)))
@@ -208,7 +208,7 @@ Public Class MappingTests
             SetField(form, "_crmStatusMappingList", New CRMStatusMappingCollection From {
                 New CRMStatusMappingItem With {.CRMStatusId = 2, .CRMReasonId = 201}, New CRMStatusMappingItem With {.CRMStatusId = 4, .CRMReasonId = -1},
                 New CRMStatusMappingItem With {.CRMStatusId = -1, .CRMReasonId = -1}})
-            Run(form, "DisplayCurrentMappingCount")
+            CallMember(form, "DisplayCurrentMappingCount")
             Assert.Equal("Enrollment Status(es) 2 of 3 are mapped.", form.lblMappingCount.Text)
         End Using
     End Sub
@@ -266,13 +266,13 @@ Public Class MappingTests
 
     Private Shared Function OpenLocationMapping() As FrmCRMLocationMapping
         Dim form As New FrmCRMLocationMapping With {.UserId = SupervisorId, .SchoolId = SchoolId, .IsAuthenticated = True}
-        Run(form, "FrmCRMLocationMapping_Load", form, EventArgs.Empty)
+        CallMember(form, "FrmCRMLocationMapping_Load", form, EventArgs.Empty)
         Return form
     End Function
 
     Private Shared Function OpenStatusMapping() As FrmCRMStatusMapping
         Dim form As New FrmCRMStatusMapping With {.UserId = SupervisorId, .SchoolId = SchoolId, .IsAuthenticated = True}
-        Run(form, "FrmCRMStatusMapping_Load", form, EventArgs.Empty)
+        CallMember(form, "FrmCRMStatusMapping_Load", form, EventArgs.Empty)
         Return form
     End Function
 
@@ -307,10 +307,6 @@ Public Class MappingTests
         End Using
         Return captions
     End Function
-
-    Private Shared Sub Run(ByVal target As Object, ByVal name As String, ParamArray args() As Object)
-        target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
-    End Sub
 
     Private Shared Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
         target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(target, value)

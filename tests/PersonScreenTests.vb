@@ -58,10 +58,6 @@ Public Class PersonScreenTests
         End Sub
     End Class
 
-    Private Shared Sub Run(target As Object, handler As String, ParamArray args() As Object)
-        target.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
-    End Sub
-
     Private Shared Function Start() As School
         UseDatabase()
         DevExpress.LookAndFeel.UserLookAndFeel.Default.SkinName = "Caramel"   ' as the main form sets it
@@ -167,7 +163,7 @@ Public Class PersonScreenTests
                                   frm.BtnSave.PerformClick()
                               End Sub)
             d.On("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.OK)
-            d.On("FrmPerson", Sub(f) Run(frm, "ProcessDialogKey", Keys.Escape))   ' Esc exits, asking about the changes
+            d.On("FrmPerson", Sub(f) CallMember(frm, "ProcessDialogKey", Keys.Escape))   ' Esc exits, asking about the changes
             d.On("ExitForm", Sub(f) f.DialogResult = DialogResult.No)
             frm.ShowDialog()
             Assert.Equal({"FrmPerson: Person Information", "MessageBoxForm: The last name is required for this person. Please Correct.",
@@ -238,7 +234,7 @@ Public Class PersonScreenTests
             d.On("FrmPerson", Sub(f)
                                   age = frm.LBLAge.Text
                                   frm.GV_Address.FocusedRowHandle = 1
-                                  Run(frm, "GC_Address_KeyDown", frm.GC_Address, New KeyEventArgs(Keys.Enter))
+                                  CallMember(frm, "GC_Address_KeyDown", frm.GC_Address, New KeyEventArgs(Keys.Enter))
                               End Sub)
             d.On("FrmPersonAddress", Sub(f)
                                          Dim a = DirectCast(f, FrmPersonAddress)
@@ -255,7 +251,7 @@ Public Class PersonScreenTests
                                   frm.GV_Phone.FocusedRowHandle = 1
                                   frm.BtnPhoneUp.PerformClick()
                                   frm.GV_Phone.FocusedRowHandle = 0
-                                  Run(frm, "GC_Phone_KeyDown", frm.GC_Phone, New KeyEventArgs(Keys.Enter))
+                                  CallMember(frm, "GC_Phone_KeyDown", frm.GC_Phone, New KeyEventArgs(Keys.Enter))
                               End Sub)
             d.On("FrmPersonTelephone", Sub(f)
                                            Dim t = DirectCast(f, FrmPersonTelephone)
@@ -337,11 +333,11 @@ Public Class PersonScreenTests
         Dim photo As Byte() = Nothing
         Using frm As New FrmPerson(school), d As New Driver()
             frm.Person = Person.Load(p.PersonId, True)
-            d.On("FrmPerson", Sub(f) Run(frm, "PE_Photo_MouseDoubleClick", frm.PE_Photo, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
+            d.On("FrmPerson", Sub(f) CallMember(frm, "PE_Photo_MouseDoubleClick", frm.PE_Photo, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
             d.On("FrmPhotoEditor", Sub(f)
                                        Dim editor = DirectCast(f, FrmPhotoEditor)
                                        Dim drop As New DataObject(DataFormats.FileDrop, New String() {png})
-                                       Run(editor, "PbMain_DragDrop", editor.PbMain, New DragEventArgs(drop, 0, 5, 5, DragDropEffects.Copy, DragDropEffects.Copy))
+                                       CallMember(editor, "PbMain_DragDrop", editor.PbMain, New DragEventArgs(drop, 0, 5, 5, DragDropEffects.Copy, DragDropEffects.Copy))
                                        editor.BtnRotateRight.PerformClick()   ' the bottom-left (red) corner turns to the top left
                                        editor.BtnSave.PerformClick()
                                    End Sub)

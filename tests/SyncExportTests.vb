@@ -34,10 +34,6 @@ Public Class SyncExportTests
         End Using
     End Function
 
-    Private Shared Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
-        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
-    End Function
-
     ''' <summary>
     ''' The CRM stand-in for the program's classes, signed in with credentials stored for SyncUserId.
     ''' </summary>
@@ -185,7 +181,7 @@ Public Class SyncExportTests
             Assert.False(form.IsDisposed)
             ' What Load does before the wait list is read, with the mapping of an organisation whose one family (a
             ' sponsor's name and address with commas) no other test reads.
-            CallPrivate(form, "GridSetup")
+            CallMember(form, "GridSetup")
             form.GetType().GetField("_crmSchoolMapping", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, New Support.TelmeTia.CRMSchoolMappingItem With {.SchoolId = SchoolId, .CRMOrganizationId = "7003"})
             form.LoadWebServiceData()
             Assert.Equal(1, form.GV_Child.RowCount)
@@ -213,7 +209,7 @@ Public Class SyncExportTests
                         Next
                     End Sub
                 timer.Start()
-                CallPrivate(form, "BtnExport_Click", form.BtnExport, EventArgs.Empty)
+                CallMember(form, "BtnExport_Click", form.BtnExport, EventArgs.Empty)
             End Using
         End Using
 
@@ -261,7 +257,7 @@ Public Class SyncExportTests
                         If Not unlockSent Then
                             shownWhileLocked = Application.OpenForms.OfType(Of LockScreenHelper.LockSplash)().Any(Function(f) f.Visible AndAlso f.Modal)
                             unlockSent = True
-                            CallPrivate(form, "WndProc", Message.Create(handle, 34640, IntPtr.Zero, IntPtr.Zero))
+                            CallMember(form, "WndProc", Message.Create(handle, 34640, IntPtr.Zero, IntPtr.Zero))
                         Else
                             ' A splash that the unlock message left open is closed here, so that the test fails instead of waiting.
                             For Each splash As Form In Application.OpenForms.OfType(Of LockScreenHelper.LockSplash)().ToList()
@@ -272,7 +268,7 @@ Public Class SyncExportTests
                     End Sub
                 timer.Start()
                 ' Returns once the modal splash has closed.
-                CallPrivate(form, "WndProc", Message.Create(handle, 33360, IntPtr.Zero, IntPtr.Zero))
+                CallMember(form, "WndProc", Message.Create(handle, 33360, IntPtr.Zero, IntPtr.Zero))
             End Using
             Assert.True(shownWhileLocked)
             Assert.False(closedByTest)

@@ -45,4 +45,9 @@ Public Module TestEnvironment
         End Using
     End Function
 
+    ''' <summary>Runs a form's own handler or method by name, as its event or the program would.</summary>
+    Public Function CallMember(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(target, args)
+    End Function
+
 End Module
