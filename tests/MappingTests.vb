@@ -295,16 +295,13 @@ Public Class MappingTests
     ''' <summary>Runs an action and closes each modal dialog it opens; returns their captions, each followed by ";".</summary>
     Private Shared Function WithDialogsClosed(ByVal action As Action) As String
         Dim captions As String = ""
-        Using timer As New Timer With {.Interval = 200}
-            AddHandler timer.Tick, Sub()
-                                       For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
-                                           captions &= dialog.Text & ";"
-                                           dialog.Close()
-                                       Next
-                                   End Sub
-            timer.Start()
-            action()
-        End Using
+        RunWithDialogs(Function()
+                           action()
+                           Return True
+                       End Function, Sub(dialog)
+                                         captions &= dialog.Text & ";"
+                                         dialog.Close()
+                                     End Sub)
         Return captions
     End Function
 

@@ -50,4 +50,25 @@ Public Module TestEnvironment
         Return target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(target, args)
     End Function
 
+    ''' <summary>
+    ''' Runs body; each modal dialog it shows is handed to onDialog once per showing, from the dialog's message loop
+    ''' (posted by a timer, which Mono does not let tick again while its Tick handler runs).
+    ''' </summary>
+    Public Function RunWithDialogs(Of T)(ByVal body As Func(Of T), ByVal onDialog As Action(Of Form)) As T
+        Dim handled As New HashSet(Of Form)
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                        If dialog.Modal AndAlso dialog.Visible AndAlso handled.Add(dialog) Then
+                            AddHandler dialog.VisibleChanged, Sub() handled.Remove(dialog)
+                            dialog.BeginInvoke(onDialog, dialog)
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+            Return body()
+        End Using
+    End Function
+
 End Module
