@@ -36,11 +36,11 @@ for i in $(seq 1 3600); do
   [ -n "${SUMMARY_AT:-}" ] && [ $((i - SUMMARY_AT)) -ge 60 ] && break
   sleep 1
 done
-kill -9 $RUNNER_PID 2>/dev/null
+if kill -0 $RUNNER_PID 2>/dev/null; then kill -9 $RUNNER_PID; STATUS=0; else wait $RUNNER_PID; STATUS=$?; fi
 cat "$LOG"
 SUMMARY=$(grep -E "Total: [0-9]+" "$LOG" | tail -1)
 TOTAL=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$SUMMARY"); FAILED=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$SUMMARY")
 ERRORS=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$SUMMARY"); SKIPPED=$(sed -E 's/.*Skipped: ([0-9]+).*/\1/' <<<"$SUMMARY")
 if [ -z "$SUMMARY" ]; then echo "0 passed, 1 failed"; exit 1; fi
 echo "$((TOTAL - FAILED - SKIPPED)) passed, $((FAILED + ERRORS)) failed"
-[ "$FAILED" -eq 0 ] && [ "$ERRORS" -eq 0 ]
+[ "$STATUS" -eq 0 ] && [ "$FAILED" -eq 0 ] && [ "$ERRORS" -eq 0 ]
