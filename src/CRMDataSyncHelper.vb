@@ -101,12 +101,10 @@ Public Class CRMDataSyncHelper
     End Sub
 
     Public Function GetCentersData() As CRMData.CRMPostDataCentersOnly
-        EnsureLoaded()
         Return New CRMData.CRMPostDataCentersOnly With {.SchoolInfoList = New List(Of CRMData.SchoolInfo) From {_schoolInfo}}
     End Function
 
     Public Function GetClassroomData() As CRMData.CRMClassroomsPostData
-        EnsureLoaded()
         Return New CRMData.CRMClassroomsPostData With {.Classrooms = _classrooms}
     End Function
 
@@ -116,7 +114,6 @@ Public Class CRMDataSyncHelper
     ''' are added to TotalAccounts and TotalPayors, and the body carries the running totals.
     ''' </summary>
     Public Function GetAccountData(enrollmentStatusTid As Integer, crmStatusId As Integer, reasonId As Integer?) As CRMData.CRMPostDataByStatus
-        EnsureLoaded()
         Dim data As New CRMData.CRMPostDataByStatus With {.SchoolInfo = _schoolInfo, .Accounts = New List(Of CRMData.AccountByStatus),
                                                           .Classrooms = New List(Of CRMData.Classroom), .GrandTotalAccounts = _grandTotalAccounts}
         Dim childIds As List(Of Integer) = Nothing
@@ -148,12 +145,6 @@ Public Class CRMDataSyncHelper
         Return data
     End Function
 
-    Private Sub EnsureLoaded()
-        If _data Is Nothing Then
-            Throw New InvalidOperationException("CRM Sync Service: PreloadNewSync must run before the sync data is read.")
-        End If
-    End Sub
-
     Private Sub LoadData(sql As String, fromDate As Date?)
         Using dal As New SqlDataAccessLayer()
             dal.CreateConnection(DatabaseHelper.ConnectionString)
@@ -162,9 +153,6 @@ Public Class CRMDataSyncHelper
             If fromDate.HasValue Then dal.AddParameter("@FromDate", fromDate.Value)
             _data = dal.ExecuteDataSet()
         End Using
-        If _data.Tables.Count <= RS_CLASSROOMS Then
-            Throw New InvalidOperationException(String.Format("CRM Sync Service: the sync query returned {0} result sets instead of {1}.", _data.Tables.Count, RS_CLASSROOMS + 1))
-        End If
 
         _schoolInfo = New CRMData.SchoolInfo With {.LocationId = _crmLocationId}
         For Each r As DataRow In _data.Tables(RS_HOURS).Rows

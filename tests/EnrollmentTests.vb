@@ -2,7 +2,8 @@ Imports TelmeTia.Support
 Imports TelmeTia.Support.AR
 
 ''' <summary>
-''' J4/J5: enrolling a wait-list family with AR.WaitListEnrollment, as FrmWaitlistEnrollment calls it. Every test
+''' J4/J5: enrolling a wait-list family with AR.WaitListEnrollment, as FrmWaitlistEnrollment calls it once its own checks
+''' pass (an empty account key is refused by the form's Enroll handler). Every test
 ''' uses its own names, account keys and CRM ids (99xxx), none of which are in the CRM stand-in's data.
 ''' </summary>
 Public Class EnrollmentTests
@@ -111,11 +112,17 @@ Public Class EnrollmentTests
         UseDatabase()
         Dim school As New School With {.SchoolId = SchoolId}
         school.Load()
-        Dim refused As Person = Sponsor("Ysolde", "Pennycuick")
-        Dim ex As ArgumentException = Assert.Throws(Of ArgumentException)(
-            Sub() WaitListEnrollment.WaitListEnrollmentNewAccount(school, refused, Nothing, New List(Of WaitlistChild) From {Child(99301, "Corin", "Pennycuick", 30, 1)},
-                                                                  20, -999, "  ", 40, SupervisorId, 1, Nothing))
-        Assert.StartsWith("Account Key is a required field", ex.Message)
+        Dim shown As New List(Of String)
+        Using form As New FrmWaitlistEnrollment(SchoolId, SupervisorId, Sponsor("Ysolde", "Pennycuick"), New List(Of WaitlistChild) From {Child(99301, "Corin", "Pennycuick", 30, 1)},
+                                                0, Nothing, 0, Nothing)
+            form.TEAccountKey.Text = "  "
+            RunWithDialogs(Function() CallMember(form, "BtnEnroll_Click", form.BtnEnroll, EventArgs.Empty),
+                           Sub(dialog)
+                               shown.Add(DialogText(dialog))
+                               dialog.Close()
+                           End Sub)
+        End Using
+        Assert.Equal({"Account Key is a required field"}, shown)
         Assert.Equal(0, Count("SELECT COUNT(*) FROM G_Person WHERE LastName = 'Pennycuick'"))
 
         Dim enrolled As WaitlistChild = Child(99302, "Leopold", "Fairweather", 30, 1)

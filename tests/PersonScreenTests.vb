@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports TelmeTia.Support
 Imports TelmeTia.Support.Forms
 
@@ -29,7 +28,7 @@ Public Class PersonScreenTests
             If top Is Nothing Then Return
             If _steps.Count > 0 AndAlso _steps.Peek().Key = top.GetType().Name Then
                 Dim [step] As Action(Of Form) = _steps.Dequeue().Value
-                Seen.Add(top.GetType().Name & ": " & Text(top))
+                Seen.Add(top.GetType().Name & ": " & DialogText(top))
                 _last = Now
                 _top = Nothing
                 ' Run outside the tick, so the timer keeps ticking while the step shows a modal dialog.
@@ -41,17 +40,11 @@ Public Class PersonScreenTests
                                                End Try
                                            End Sub))
             ElseIf (Now - _last).TotalSeconds > 20 Then
-                Seen.Add("no step for " & top.GetType().Name & ": " & Text(top))
+                Seen.Add("no step for " & top.GetType().Name & ": " & DialogText(top))
                 _last = Now
                 top.BeginInvoke(New Action(AddressOf top.Close))
             End If
         End Sub
-
-        ''' <summary>A message box's message (Mono keeps it in its first string field), else the caption.</summary>
-        Private Shared Function Text(f As Form) As String
-            If f.GetType().Name <> "MessageBoxForm" Then Return f.Text
-            Return CStr(f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).First(Function(x) x.FieldType Is GetType(String)).GetValue(f))
-        End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
             _timer.Dispose()

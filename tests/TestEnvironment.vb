@@ -50,6 +50,12 @@ Public Module TestEnvironment
         Return target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(target, args)
     End Function
 
+    ''' <summary>A message box's message (Mono keeps it in its first string field), else the caption.</summary>
+    Public Function DialogText(ByVal f As Form) As String
+        If f.GetType().Name <> "MessageBoxForm" Then Return f.Text
+        Return CStr(f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).First(Function(x) x.FieldType Is GetType(String)).GetValue(f))
+    End Function
+
     ''' <summary>
     ''' Runs body; each modal dialog it shows is handed to onDialog once per showing, from the dialog's message loop
     ''' (posted by a timer, which Mono does not let tick again while its Tick handler runs).

@@ -5,9 +5,9 @@ Namespace Support.AR
 
     ''' <summary>
     ''' Writes an enrollment from the wait list: the sponsors and children as persons, the account
-    ''' and its payors, each child's child-school row, relationships, enrollment and log entry, and
-    ''' the CRM child ids. Everything is written in one transaction, which is rolled back on any
-    ''' failure.
+    ''' and its payors, each child's child-school row, relationships, enrollment and log entry are
+    ''' written in one transaction, which is rolled back on any failure. Once it has committed, the
+    ''' CRM child ids are recorded through ExternalSystemMapping.UpdatePersonAsEnrolled.
     ''' </summary>
     Public NotInheritable Class WaitListEnrollment
 
@@ -26,9 +26,6 @@ Namespace Support.AR
                                                             secondRelationshipID As Integer, payerRelationshipID As Integer, accountID As Integer,
                                                             logTypeID As Integer, userID As Integer, payers As Integer,
                                                             originals As Dictionary(Of String, String))
-            If accountID <= 0 Then
-                Throw New ArgumentException("An existing account must be selected.", "accountID")
-            End If
             Enroll(school, primarySponsor, secondSponsor, payer, children, primaryRelationshipID, secondRelationshipID, payerRelationshipID,
                    accountID, Nothing, logTypeID, userID, payers, originals)
         End Sub
@@ -41,9 +38,6 @@ Namespace Support.AR
                                                        children As List(Of WaitlistChild), primaryRelationshipID As Integer,
                                                        secondRelationshipID As Integer, accountKey As String, logTypeID As Integer,
                                                        userID As Integer, payers As Integer, originals As Dictionary(Of String, String))
-            If String.IsNullOrEmpty(accountKey) OrElse accountKey.Trim().Length = 0 Then
-                Throw New ArgumentException("Account Key is a required field.", "accountKey")
-            End If
             Enroll(school, primarySponsor, secondSponsor, Nothing, children, primaryRelationshipID, secondRelationshipID, 0,
                    0, accountKey, logTypeID, userID, payers, originals)
         End Sub
@@ -55,10 +49,7 @@ Namespace Support.AR
                                   children As List(Of WaitlistChild), primaryRelationshipID As Integer, secondRelationshipID As Integer,
                                   payerRelationshipID As Integer, accountID As Integer, accountKey As String, logTypeID As Integer,
                                   userID As Integer, payers As Integer, originals As Dictionary(Of String, String))
-            If school Is Nothing Then Throw New ArgumentNullException("school")
-            If children Is Nothing Then Throw New ArgumentNullException("children")
             Dim selected As List(Of WaitlistChild) = children.FindAll(Function(c) c.IsSelected)
-            If selected.Count = 0 Then Throw New ArgumentException("No child is selected for enrollment.", "children")
 
             ' Everything read on other connections is read before the transaction starts, so no
             ' read waits on rows this transaction has locked.
@@ -135,10 +126,6 @@ Namespace Support.AR
                                                                .LogSheetTID = logTypeID, .ZalneVelUserId = userID, .Comment = comment}
                             log.Save(tx)
                         End If
-
-                        If wc.WaitListID > 0 AndAlso mappingKey > 0 Then
-                            MapCrmChild(mappingKey, school.SchoolId, child.PersonId, wc.WaitListID.ToString(), tx)
-                        End If
                     Next
 
                     dal.CommitTransaction()
@@ -156,9 +143,11 @@ Namespace Support.AR
                 End Try
             End Using
 
-            ' The caller reports the enrolled children to the CRM by their person ids.
+            ' The caller reports the enrolled children to the CRM by their person ids. The CRM child
+            ' ids are recorded on a connection of their own, so only once the enrollment is committed.
             For i As Integer = 0 To selected.Count - 1
                 selected(i).PersonId = childPersons(i).PersonId
+                ExternalSystemMapping.UpdatePersonAsEnrolled(school.SchoolId, mappingKey, childPersons(i).PersonId, selected(i).WaitListID.ToString())
             Next
         End Sub
 
@@ -246,29 +235,6 @@ Namespace Support.AR
                 Throw New InvalidOperationException(String.Format("{0}: the enrollment status on {1} is already set or another period covers that date.",
                                                                   wc.FullnameFirstLast, startDate.ToShortDateString()))
             End If
-        End Sub
-
-        ''' <summary>
-        ''' Records the CRM child id against the person under the CRM person mapping, so the wait
-        ''' list shows the child as already imported.
-        ''' </summary>
-        Private Shared Sub MapCrmChild(mappingKey As Integer, schoolId As Integer, personId As Integer, crmId As String, tx As SqlTransaction)
-            Using dal As New SqlDataAccessLayer()
-                dal.CreateConnection(DatabaseHelper.ConnectionString, tx)
-                dal.Query(CommandType.Text) = "SELECT COUNT(1) FROM G_ExternalSystemKey WHERE ExternalSystemMapID = @ExternalSystemMapID AND SchoolID = @SchoolID AND ExternalSystemKeyVal = @CRMPersonID"
-                dal.AddParameter("@ExternalSystemMapID", mappingKey)
-                dal.AddParameter("@SchoolID", schoolId)
-                dal.AddParameter("@CRMPersonID", crmId)
-                If dal.ExecuteScalarInt() > 0 Then Return
-
-                dal.Query(CommandType.Text) = "INSERT INTO G_ExternalSystemKey (ExternalSystemMapID, SchoolID, InternalIntID, ExternalSystemKeyVal, CreatedDate) VALUES (@ExternalSystemMapID, @SchoolID, @PersonID, @CRMPersonID, @CreatedDate)"
-                dal.AddParameter("@ExternalSystemMapID", mappingKey)
-                dal.AddParameter("@SchoolID", schoolId)
-                dal.AddParameter("@PersonID", personId)
-                dal.AddParameter("@CRMPersonID", crmId)
-                dal.AddParameter("@CreatedDate", Now)
-                dal.ExecuteNonQuery()
-            End Using
         End Sub
 
         ''' <summary>
