@@ -233,7 +233,7 @@ Public Class FrmCRMLocationMapping
             Dim end_index As Integer = ex.Message.IndexOf("(crmError)", start_index) - 1
             Dim CRMErrormsg As String = ex.Message
             If (start_index >= 0 AndAlso end_index > 0 AndAlso end_index > start_index) Then
-                CRMErrormsg = ex.Message.Substring(start_index, end_index - start_index)
+                CRMErrormsg = ex.Message.Substring(start_index, end_index - start_index + 1)
                 XtraMessageBox.Show(LookAndFeel, CRMErrormsg, "CRM Locations", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 Forms.ExceptionForm.ShowDialog(Me, ex, "BtnDownLoadCRMLocations_Click", "CRM Locations", "")
@@ -439,8 +439,8 @@ Public Class FrmCRMLocationMapping
             CRMMappingCollections.SaveSchoolMappingData(_crmMappingList, UserId)
             ' Reloading after the save gives a list that matches what was stored and clears the
             ' dirty state. IsChanged tells the caller that a save happened.
-            LoadZalnevelSchoolMapping()
             BtnSave.Enabled = False
+            LoadZalnevelSchoolMapping()
             IsChanged = True
         Catch ex As Exception
             Throw
