@@ -391,10 +391,10 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
             ElseIf ex.Message.Contains("(crmError)") Then
                 Me.Cursor = Cursors.Default
                 ' The 10 skipped here is the length of "(crmError)"; the CRM text sits between two
-                ' such markers. With no second marker, IndexOf gives -1, index2 becomes -2, the
+                ' such markers. With no second marker, IndexOf gives -1, index2 becomes -1, the
                 ' guard fails and the full exception dialog is shown instead.
                 Dim index1 As Integer = ex.Message.IndexOf("(crmError)") + 10
-                Dim index2 As Integer = ex.Message.IndexOf("(crmError)", index1) - 1
+                Dim index2 As Integer = ex.Message.IndexOf("(crmError)", index1)
                 If index1 >= 0 AndAlso index2 > 0 AndAlso index2 > index1 Then
                     Dim crmMessage As String = ex.Message.Substring(index1, index2 - index1)
                     XtraMessageBox.Show(Me.LookAndFeel, crmMessage, String.Format("{0}", "TelmeTia"), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -522,6 +522,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
         Try
             Dim success As Boolean = ProcessCRMMapping()
             If Not success Then
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
             ' The web service data is reloaded only when the mapping screen reported a change.
