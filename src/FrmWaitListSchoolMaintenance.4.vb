@@ -54,8 +54,8 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
             Dim wc As WaitlistChild
             Dim comment As String
             ' When the focused child is already imported, the sponsor is still taken from the
-            ' focused row. The search only checks whether some later row, in view order, is not
-            ' yet imported; m ends as Nothing if none is.
+            ' focused row. The search only checks whether some row of that sponsor, in view order,
+            ' is not yet imported; m ends as Nothing if none is.
             If DirectCast(m.Item("IsAlreadyImported"), Integer) = 1 Then ' then get next child that has not be enrolled
 
                 ' Column 1 of the row view is read as the sponsor id here and in the other
@@ -63,16 +63,16 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
                 _activeEnrollmentSponsor = CType(m.Item(1), Integer)
                 enrolled = True
                 m = Nothing
-                For i As Integer = GV_Child.FocusedRowHandle + 1 To GV_Child.RowCount - 1
+                For i As Integer = 0 To GV_Child.RowCount - 1
                     m = CType(GV_Child.GetRow(i), DataRowView)
-                    If DirectCast(m.Item("IsAlreadyImported"), Integer) = 0 Then
+                    If DirectCast(m.Item("IsAlreadyImported"), Integer) = 0 AndAlso CType(m.Item(1), Integer) = _activeEnrollmentSponsor Then
                         Exit For
                     End If
                     m = Nothing
                 Next
             End If
 
-            ' Reached as Nothing only when every row after the focused one is already imported.
+            ' Reached as Nothing only when every row of the focused sponsor is already imported.
             If m Is Nothing Then
                 XtraMessageBox.Show(LookAndFeel, "No children to enroll. ", "Enrollment failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub

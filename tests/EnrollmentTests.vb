@@ -149,4 +149,31 @@ Public Class EnrollmentTests
         Assert.Equal(1, Count("SELECT COUNT(*) FROM AR_LogTableChild WHERE ChildSchoolID = @p0", childSchool))
     End Sub
 
+    ''' <summary>
+    ''' The main form's Enroll on a child already imported takes the children of that child's family still waiting; with
+    ''' none waiting it refuses, whatever other families wait below.
+    ''' </summary>
+    <Fact>
+    Public Sub EnrollOnAnImportedChildWhoseFamilyHasNoneWaitingIsRefused()
+        SyncExportTests.UseCrm()
+        ExternalSystemMapping.UpdatePersonAsEnrolled(SchoolId, ExternalSystemMapping.PersonMappingKey, 1, "9203")
+        Dim shown As New List(Of String)
+        Try
+            Using form As FrmWaitListSchoolMaintenance = SyncExportTests.StartMainForm()
+                CallMember(form, "GridSetup")
+                form.GetType().GetField("_crmSchoolMapping", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(form, New Support.TelmeTia.CRMSchoolMappingItem With {.SchoolId = SchoolId, .CRMOrganizationId = "7001"})
+                form.LoadWebServiceData()
+                form.GV_Child.FocusedRowHandle = Enumerable.Range(0, form.GV_Child.RowCount).Single(Function(h) CInt(form.GV_Child.GetDataRow(h)("ChildID")) = 9203)
+                RunWithDialogs(Function() CallMember(form, "BtnEnroll_Click", form.BtnEnroll, EventArgs.Empty),
+                               Sub(dialog)
+                                   shown.Add(DialogText(dialog))
+                                   dialog.Close()
+                               End Sub)
+            End Using
+        Finally
+            QueryValue("DELETE FROM G_ExternalSystemKey WHERE ExternalSystemKeyVal = @p0", "9203")
+        End Try
+        Assert.Equal({"No children to enroll. "}, shown)
+    End Sub
+
 End Class

@@ -19,7 +19,7 @@ Public Class SyncExportTests
     End Function
 
     ''' <summary>The main form as the host starts it: for the constructor, the process's command line holds the host's three arguments.</summary>
-    Private Shared Function StartMainForm() As FrmWaitListSchoolMaintenance
+    Friend Shared Function StartMainForm() As FrmWaitListSchoolMaintenance
         Dim own() As String = Environment.GetCommandLineArgs()
         ' A start-up gate's message box is closed, so that the test fails on the closed form instead of waiting.
         Using watchdog As New System.Windows.Forms.Timer With {.Interval = 500}
@@ -37,7 +37,7 @@ Public Class SyncExportTests
     ''' <summary>
     ''' The CRM stand-in for the program's classes, signed in with credentials stored for SyncUserId.
     ''' </summary>
-    Private Shared Sub UseCrm()
+    Friend Shared Sub UseCrm()
         UseDatabase(SyncUserId)
         Dim credentials As New CRMCredentialManager()
         If credentials.HasValues() Then Return
