@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
 
             sponsorRow("CRMChildRel") = If(sp.Sponsor.RelationToChild Is Nothing, String.Empty, sp.Sponsor.RelationToChild)
 
-            sponsorRow("CRMInfo") = FormatCRMInformation("Alternate Email Address", sponsorRow("CRMInfo"), sp.Sponsor.AlternateEmail.Trim)
+            sponsorRow("CRMInfo") = FormatCRMInformation("Alternate Email Address", sponsorRow("CRMInfo"), sp.Sponsor.AlternateEmail?.Trim)
             sponsorRow("CRMInfo") = FormatCRMInformation("Special Employee", sponsorRow("CRMInfo"), sp.SpecialEmployer)
 
             If sp.SourceType IsNot Nothing Then

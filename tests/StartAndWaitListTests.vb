@@ -132,7 +132,7 @@ Public Class StartAndWaitListTests
     ''' The rules of the conversion of the CRM's families into the grid: a family whose children are all withdrawn and a
     ''' withdrawn child are left out; a child whose CRM id is stored for this school is flagged imported, one stored for
     ''' another school is not; a missing first or last name becomes "Unknown" and is flagged, and the missing-name note
-    ''' shows only while such a child is listed.
+    ''' shows only while such a child is listed; a guardian without an alternate email is converted too.
     ''' </summary>
     <Fact>
     Public Sub ConversionLeavesOutWithdrawnAndFlagsImportedChildrenAndMissingNames()
@@ -161,6 +161,10 @@ Public Class StartAndWaitListTests
         Assert.True(form.lblMissingData.Visible)
         Assert.Equal({"99105|Hill, Cy|0|0"}, convert(families({child(99105, "Cy", "Hill", "Waitlist")})))
         Assert.False(form.lblMissingData.Visible)
+        ' A guardian the CRM sends without an alternate email.
+        Dim withoutAlternateEmail = families({child(99106, "Di", "Hill", "Waitlist")})
+        withoutAlternateEmail(0).Sponsor.AlternateEmail = Nothing
+        Assert.Equal({"99106|Hill, Di|0|0"}, convert(withoutAlternateEmail))
     End Sub
 
     ''' <summary>Runs StartAndWaitListProgram in a child process with the given arguments; the lines it printed.</summary>
