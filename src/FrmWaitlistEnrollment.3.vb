@@ -277,6 +277,14 @@ Partial Friend NotInheritable Class FrmWaitlistEnrollment
         End If
     End Sub
 
+    Private _italicItemFont As Font
+    Private _regularItemFont As Font
+
+    Private Sub FrmWaitlistEnrollment_ItemFontsDisposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If _italicItemFont IsNot Nothing Then _italicItemFont.Dispose()
+        If _regularItemFont IsNot Nothing Then _regularItemFont.Dispose()
+    End Sub
+
     Private Sub CBEAccountKey_DrawItem(sender As Object, e As ListBoxDrawItemEventArgs) Handles CBEAccountKey.DrawItem
         Dim n As BasicItem = CType(e.Item, BasicItem)
         If n IsNot Nothing Then
@@ -284,9 +292,11 @@ Partial Friend NotInheritable Class FrmWaitlistEnrollment
             ' Items with ItemID 1 are drawn in italics. Every other item resets to regular so the
             ' font does not carry over between items.
             If n.ItemID = 1 Then
-                e.Appearance.Font = New Font(e.Appearance.GetFont(), FontStyle.Italic)
+                If _italicItemFont Is Nothing Then _italicItemFont = New Font(e.Appearance.GetFont(), FontStyle.Italic)
+                e.Appearance.Font = _italicItemFont
             Else
-                e.Appearance.Font = New Font(e.Appearance.GetFont(), FontStyle.Regular)
+                If _regularItemFont Is Nothing Then _regularItemFont = New Font(e.Appearance.GetFont(), FontStyle.Regular)
+                e.Appearance.Font = _regularItemFont
             End If
 
 
@@ -508,6 +518,7 @@ Partial Friend NotInheritable Class FrmWaitlistEnrollment
             Me.DDBtnChangeSecondSponsor.Enabled = False
         Else
             Me.GC_SecondSponsor.Enabled = True
+            Me.CBESecondMakePayor.Enabled = True
             Me.Cbe_RelationshipSponsor2.Enabled = True
             Me.DDBtnChangeSecondSponsor.Enabled = True
         End If
