@@ -467,17 +467,17 @@ Partial Class FrmWaitlistEnrollment
 
             Dim selectedChild = CType(GVChildren.GetRow(GVChildren.FocusedRowHandle), WaitlistChild)
             Dim msgString As String
+            Dim childIndex = GVChildren.GetDataSourceRowIndex(GVChildren.FocusedRowHandle)
 
             ' Rows after the original waiting-list children were added on this screen. Those rows
             ' are removed, and original rows have their merge undone.
-            If GVChildren.FocusedRowHandle > _originalWaitlistChildren.Count - 1 Then
+            If childIndex > _originalWaitlistChildren.Count - 1 Then
 
                 msgString = "Are you sure you want to remove the currently selected child, which was added by you using the Add New Child or Add Existing Child buttons?"
                 If ConfirmationMessageBox(msgString, "Remove Added Child") = DialogResult.No Then
                     Exit Sub
                 Else
-                    _waitlistChildren.RemoveAt(GVChildren.FocusedRowHandle)
-                    GVChildren.DeleteRow(GVChildren.FocusedRowHandle)
+                    _waitlistChildren.RemoveAt(childIndex)
                 End If
 
             Else

@@ -202,6 +202,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Return If(h < 0, GridControl.InvalidRowHandle, h)
         End Function
 
+        ''' <summary>The data source index of a shown row (InvalidRowHandle when the handle shows none).</summary>
+        Public Function GetDataSourceRowIndex(ByVal rowHandle As Integer) As Integer
+            Return If(IsValidRowHandle(rowHandle), _rows(rowHandle), GridControl.InvalidRowHandle)
+        End Function
+
         ''' <summary>Sets a field of a row (through the column of that field, if any) and raises CellValueChanged; an editor open on that cell takes the new value, so closing it does not post the old one back.</summary>
         Public Sub SetRowCellValue(ByVal rowHandle As Integer, ByVal fieldName As String, ByVal value As Object)
             Dim column As GridColumn = Columns(fieldName)
