@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class FrmWaitlistEnrollment
                If ConfirmationMessageBox(msg, "Cancel Merge or Replace") = DialogResult.No Then
                   Return
                End If
-               _secondarySponsor = _originalSecondarySponsor
+               _secondarySponsor = CType(_originalSecondarySponsor.Clone(), Person)
                Dim sponsors As New List(Of Person)
                sponsors.Add(_secondarySponsor)
                GC_SecondSponsor.DataSource = sponsors
