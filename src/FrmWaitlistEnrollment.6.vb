@@ -213,7 +213,7 @@ Partial Friend NotInheritable Class FrmWaitlistEnrollment
                             pp.EndEdit()
                         End If
                         newPhone1 = False
-                    ElseIf originalPerson.PhoneNumbers.Count = 2 AndAlso String.Compare(pp.AreaCode, originalPerson.PhoneNumbers(1).AreaCode, True) = 0 _
+                    ElseIf originalPerson.PhoneNumbers.Count >= 2 AndAlso String.Compare(pp.AreaCode, originalPerson.PhoneNumbers(1).AreaCode, True) = 0 _
                             AndAlso String.Compare(pp.Phone, originalPerson.PhoneNumbers(1).Phone, True) = 0 Then
                         If pp.PhoneNumberTId <> originalPerson.PhoneNumbers(1).PhoneNumberTId Then
                             pp.BeginEdit()
