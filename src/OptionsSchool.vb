@@ -194,9 +194,9 @@ Public NotInheritable Class OptionsSchool
         If obj Is Nothing Then
             Return False
         Else
-            ' Any other type throws InvalidCastException instead of returning False.
+            ' Any other type returns False.
             If Not TypeOf obj Is OptionsSchool Then
-                Throw New InvalidCastException
+                Return False
             Else
                 With CType(obj, OptionsSchool)
                     ' Sys takes no part in equality.
