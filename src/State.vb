@@ -156,7 +156,7 @@ Public NotInheritable Class State
             Return False
         Else
             ' check the class type
-            If Not TypeOf obj Is State Then Throw New InvalidCastException()
+            If Not TypeOf obj Is State Then Return False
 
             Dim uobj As State = DirectCast(obj, State)
 
