@@ -145,7 +145,7 @@ Namespace Support.AR
             Set(ByVal value As Integer)
                 If Not value.Equals(_viewOrder) Then
                     _viewOrder = value
-                    NotifyPropertyChanged("ViewOrder")
+                    NotifyPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
