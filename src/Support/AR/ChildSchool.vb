@@ -237,7 +237,7 @@ Namespace Support.AR
                 Dim result As Object = dal.ExecuteScalar()
                 ' With no value returned, the fixed date 1/1/1900 comes back instead of an
                 ' exception.
-                If result IsNot Nothing Then
+                If result IsNot Nothing AndAlso result IsNot DBNull.Value Then
                     Return CType(result, DateTime)
                 Else
                     Return #1/1/1900#
