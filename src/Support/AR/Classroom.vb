@@ -167,9 +167,9 @@ Namespace Support.AR
                 Return result
             End Get
             Set(ByVal value As Date)
-                ' The comparison is against the last DateTime assigned, not the total. After a
+                ' The comparison checks the last DateTime assigned and the total. After a
                 ' load that set only TotalInMinutes, _inMinute still holds its default.
-                If Not _inMinute.Equals(value) Then
+                If Not _inMinute.Equals(value) OrElse _totalInMinutes <> TimeHelper.TimeToInt(True, value) Then
                     _inMinute = value
                     _totalInMinutes = TimeHelper.TimeToInt(True, value)
                     Me.NotifyPropertyChanged("InMinute")
@@ -190,7 +190,7 @@ Namespace Support.AR
                 Return result
             End Get
             Set(ByVal value As Date)
-                If Not _outMinute.Equals(value) Then
+                If Not _outMinute.Equals(value) OrElse _totalOutMinutes <> TimeHelper.TimeToInt(False, value) Then
                     _outMinute = value
                     _totalOutMinutes = TimeHelper.TimeToInt(False, value)
                     Me.NotifyPropertyChanged("OutMinute")
@@ -318,11 +318,14 @@ Namespace Support.AR
 
                     With originalData
                         _workAreaId = ._workAreaId
+                        _classroomName = ._classroomName
                         _childTeacherRatio = ._childTeacherRatio
                         _maxChildren = ._maxChildren
                         _sortOrder = ._sortOrder
                         _inMinute = ._inMinute
                         _outMinute = ._outMinute
+                        _totalInMinutes = ._totalInMinutes
+                        _totalOutMinutes = ._totalOutMinutes
 
                         Me.StoreLoadedData(._originallyLoadedData)
                     End With
@@ -350,7 +353,7 @@ Namespace Support.AR
                     AndAlso InMinute = objAsClassroom.InMinute _
                     AndAlso OutMinute = objAsClassroom.OutMinute
             Else
-                Throw New InvalidCastException
+                Return False
             End If
         End Function
 
