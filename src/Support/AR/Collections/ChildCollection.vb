@@ -221,9 +221,12 @@ Namespace Support.AR.Collections
 
 #Region "Shared Methods"
         Public Function Clone() As Object Implements ICloneable.Clone
-            ' Shallow copy: reference fields are copied, not the objects they point to, so the
-            ' clone shares the same Child instances.
-            Return MemberwiseClone()
+            ' Shallow copy: the clone gets its own list but shares the same Child instances.
+            Dim copy As New ChildCollection
+            For Each item As Child In Me
+                copy.Add(item)
+            Next
+            Return copy
         End Function
 
 #End Region
