@@ -247,6 +247,7 @@ Namespace Support.Base.Generics
 			' Clearing the inner Items raises no ListChanged event, so the flag has to be reset by
 			' hand.
 			SetDirty(False)
+			MyBase.OnListChanged(resetEvent)
 
 		End Sub
 
