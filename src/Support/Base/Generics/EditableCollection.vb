@@ -78,6 +78,8 @@ Namespace Support.Base.Generics
 				Next
 			End SyncLock
 
+			MyBase.ResetBindings()
+
 			SetDirty(False)
 
 		End Sub
