@@ -243,12 +243,11 @@ Namespace Support.Base
 
 			Dim tmp As LogTableBase
 
-			' Nothing returns False, but any other type throws InvalidCastException instead of
-			' returning False.
+			' Nothing and any other type return False.
 			If TypeOf obj Is LogTableBase Then
 				tmp = CType(obj, LogTableBase)
 			Else
-				Throw New InvalidCastException
+				Return False
 			End If
 
 			' Identifier and DetailRecordComment take no part in equality.
