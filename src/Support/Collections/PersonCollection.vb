@@ -26,13 +26,13 @@ Namespace Support.Collections
                     Dim obj As Person
                     For i As Integer = 0 To dt.Rows.Count - 1
                         obj = New Person
-                        ' Only PhotoData is checked for NULL; a NULL in any other column makes its
+                        ' Only PhotoData and DOB are checked for NULL; a NULL in any other column makes its
                         ' cast throw and stops the whole load.
                         obj.PersonId = CType(dt.Rows(i)("PersonID"), Integer)
                         obj.FirstName = CType(dt.Rows(i)("FirstName"), String)
                         obj.MiddleInit = CType(dt.Rows(i)("MiddleInit"), String)
                         obj.LastName = CType(dt.Rows(i)("LastName"), String)
-                        obj.DOB = CType(dt.Rows(i)("DOB"), Date)
+                        obj.DOB = DatabaseHelper.NullableDate(dt.Rows(i)("DOB"))
                         obj.Gender = CType(dt.Rows(i)("Gender"), String)
                         obj.Email = CType(dt.Rows(i)("Email"), String)
 
@@ -103,7 +103,7 @@ Namespace Support.Collections
                         obj.FirstName = CType(dt.Rows(i)("FirstName"), String)
                         obj.MiddleInit = CType(dt.Rows(i)("MiddleInit"), String)
                         obj.LastName = CType(dt.Rows(i)("LastName"), String)
-                        ' Unlike Load, DOB goes through DatabaseHelper.NullableDate here instead
+                        ' As in Load, DOB goes through DatabaseHelper.NullableDate here instead
                         ' of a direct cast.
                         obj.DOB = DatabaseHelper.NullableDate(dt.Rows(i)("DOB"))
                         obj.Gender = CType(dt.Rows(i)("Gender"), String)
