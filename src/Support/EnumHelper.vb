@@ -33,7 +33,7 @@ Public NotInheritable Class EnumHelper
   ''' When enumerating, in the _Framework_, not all characters are supported (ex: periods, etc).
   ''' This method allows for the easy retrieval of the <see cref="T:System.Enum"/> values.
   ''' </remarks>
-  Public Overloads Shared Function Parse(ByVal enumType As Type, ByVal value As String) As Boolean
+  Public Overloads Shared Function Parse(ByVal enumType As Type, ByVal value As String) As Object
     Return Parse(enumType, value, False)
   End Function
 
