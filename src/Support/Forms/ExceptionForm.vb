@@ -149,12 +149,13 @@ Public NotInheritable Class ExceptionForm
 
             ' A direct SqlException or SmtpException is checked first. After that, the first one
             ' found while walking the inner chain is used, and SQL is preferred only when it
-            ' appears earlier in the chain.
+            ' appears earlier in the chain. Data access layer exceptions skip the walk and are
+            ' handled by their own branches below.
             If TypeOf ex Is SqlException Then
                 sqlex = DirectCast(ex, SqlException)
             ElseIf TypeOf ex Is SmtpException Then
                 notUsed = DirectCast(ex, SmtpException)
-            ElseIf Not ex.InnerException Is Nothing Then
+            ElseIf Not ex.InnerException Is Nothing AndAlso Not TypeOf ex Is DataAccessLayerException Then
                 Dim tmpException As Exception = ex.InnerException
                 While Not tmpException Is Nothing
                     If TypeOf tmpException Is SqlException Then
