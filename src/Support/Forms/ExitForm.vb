@@ -14,11 +14,15 @@ Partial Public NotInheritable Class ExitForm
   ''' Back returns Cancel.
   ''' </summary>
   Public Overloads Shared Function ShowDialog(ByVal buttonOption As ButtonOptions, Optional ByVal formCaption As String = "", Optional ByVal labelText As String = "") As DialogResult
-    Return New ExitForm(buttonOption, formCaption, labelText).ShowDialog()
+    Using dlg As New ExitForm(buttonOption, formCaption, labelText)
+      Return dlg.ShowDialog()
+    End Using
   End Function
 
   Public Overloads Shared Function ShowDialog(ByVal ownerForm As IWin32Window, ByVal buttonOption As ButtonOptions, Optional ByVal formCaption As String = "", Optional ByVal labelText As String = "") As DialogResult
-    Return New ExitForm(buttonOption, formCaption, labelText).ShowDialog(ownerForm)
+    Using dlg As New ExitForm(buttonOption, formCaption, labelText)
+      Return dlg.ShowDialog(ownerForm)
+    End Using
   End Function
 
   Private Sub New()
