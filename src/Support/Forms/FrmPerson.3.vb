@@ -149,10 +149,10 @@ Namespace Support.Forms
                         Me.DialogResult = e_scr.ShowDialog()
                     End Using
                     If DialogResult = DialogResult.Yes Then
-                        ' If validation fails, the close is cancelled so the user can correct the
+                        ' If validation or the save fails, the close is cancelled so the user can correct the
                         ' fields instead of losing them.
                         If ValidateForm() Then
-                            BtnSave_Click(Nothing, Nothing)
+                            e.Cancel = Not SaveAll()
                             If e.Cancel Then
                                 _exitFlag = False
                                 _cancelNow = True
@@ -582,23 +582,23 @@ Namespace Support.Forms
 
 #Region "Gender"
         ''' <summary>
-        ''' The code is read from CBE_Gender's index, not RG_Gender's. It is written only when it
+        ''' The code is read from RG_Gender's index. It is written only when it
         ''' differs, so selecting the same value again makes no edit.
         ''' </summary>
         Private Sub RG_Gender_SelectedIndexChanged(sender As Object, e As EventArgs) Handles RG_Gender.SelectedIndexChanged
-            If CBE_Gender.SelectedIndex = 0 Then
+            If RG_Gender.SelectedIndex = 0 Then
                 If _person.Gender <> "U" Then
                     _person.BeginEdit()
                     _person.Gender = "U"
                     _person.EndEdit()
                 End If
-            ElseIf CBE_Gender.SelectedIndex = 1 Then
+            ElseIf RG_Gender.SelectedIndex = 1 Then
                 If _person.Gender <> "F" Then
                     _person.BeginEdit()
                     _person.Gender = "F"
                     _person.EndEdit()
                 End If
-            ElseIf CBE_Gender.SelectedIndex = 2 Then
+            ElseIf RG_Gender.SelectedIndex = 2 Then
                 If _person.Gender <> "M" Then
                     _person.BeginEdit()
                     _person.Gender = "M"
