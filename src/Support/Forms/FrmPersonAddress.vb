@@ -87,12 +87,12 @@ Friend NotInheritable Class FrmPersonAddress
         'The Me.InitializeComponent call is required for Windows Forms designer support.
         InitializeComponent()
 
-        ' Without a school the stored state is not selected; "None" picks the first item.
+        ' The stored state is selected; without a school an empty one picks the first item.
         If _isUsaAddressFormat Then
             If school IsNot Nothing Then
                 LoadStates(_address.Region)
             Else
-                LoadStates("None")
+                LoadStates(If(String.IsNullOrEmpty(_address.Region), "None", _address.Region))
             End If
         Else
             If school IsNot Nothing Then
