@@ -92,7 +92,9 @@ Namespace Support.Forms
         Private Sub BtnSearchSelect_Click(sender As Object, e As EventArgs) Handles BtnSearchSelect.Click
             ' Reloads the chosen match by id rather than using the search row, so the reconcile
             ' step works on the stored record.
-            Dim r As Int32 = CType(GridView1.GetRow(GridView1.FocusedRowHandle), Person).PersonId
+            Dim selectedRow As Person = CType(GridView1.GetRow(GridView1.FocusedRowHandle), Person)
+            If selectedRow Is Nothing Then Exit Sub
+            Dim r As Int32 = selectedRow.PersonId
             _personReconciled = Global.TelmeTia.Support.Person.Load(r, True, True)
             If ReconcileDriver() Then
                 Grp_Reconcile.Visible = True
