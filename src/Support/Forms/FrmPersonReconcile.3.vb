@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class FrmPersonReconcile
          GridView1.Appearance.HideSelectionRow.BackColor = SkinsHelper.HighlightedItem
          GridView1.Appearance.HideSelectionRow.ForeColor = SkinsHelper.HighlightedText
 
-         GridView1.FocusedRowHandle = gv.SourceRowHandle
+         If gv.IsDetailView Then GridView1.FocusedRowHandle = gv.SourceRowHandle
          GridView1.Focus()
       End If
    End Sub
@@ -440,7 +440,7 @@ Partial Friend NotInheritable Class FrmPersonReconcile
          GV_OriginalPerson.Appearance.HideSelectionRow.BackColor = SkinsHelper.HighlightedItem
          GV_OriginalPerson.Appearance.HideSelectionRow.ForeColor = SkinsHelper.HighlightedText
 
-         GV_OriginalPerson.FocusedRowHandle = gv.SourceRowHandle
+         If gv.IsDetailView Then GV_OriginalPerson.FocusedRowHandle = gv.SourceRowHandle
          GV_OriginalPerson.Focus()
       End If
    End Sub
