@@ -567,7 +567,7 @@ Partial Class FrmPersonSearch
         '
         Me.DE_GridDate.AutoHeight = False
         Me.DE_GridDate.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo, "", -1, True, False, False, DevExpress.XtraEditors.ImageLocation.MiddleCenter, Nothing, New DevExpress.Utils.KeyShortcut(System.Windows.Forms.Keys.None), SerializableAppearanceObject2, "", Nothing, Nothing, False)})
-        Me.DE_GridDate.DisplayFormat.FormatString = "d/MM/yyyy"
+        Me.DE_GridDate.DisplayFormat.FormatString = "M/d/yyyy"
         Me.DE_GridDate.DisplayFormat.FormatType = DevExpress.Utils.FormatType.DateTime
         Me.DE_GridDate.EditFormat.FormatString = "M/d/yyyy"
         Me.DE_GridDate.EditFormat.FormatType = DevExpress.Utils.FormatType.DateTime
