@@ -108,6 +108,7 @@ Namespace Support.Forms
                     ' Throws if ChildMaxAge is missing or not a whole number. The catch below then
                     ' closes the form.
                     Me._maxAge = Int32.Parse(ChildMaxAgeString)
+                    Me.Cbx_Category_SelectedIndexChanged(Me, EventArgs.Empty)
 
                     ' Only the exact string "USA" gives US captions. Any other value, including a
                     ' differently cased one, gets Region and Postal Code.
@@ -290,9 +291,9 @@ Namespace Support.Forms
             '-- we will not always need the end date
             If Me.Cbx_Category.SelectedIndex > 0 Then
                 ' Child cutoff date. Example: with ChildMaxAge 12, anyone born on or after the
-                ' date twelve years before today counts as a child, and anyone born earlier counts
-                ' as an adult. Both branches share the single @dateStr parameter.
-                tempDate = DateAdd(DateInterval.Year, -(Me._maxAge), Today)
+                ' day following the date thirteen years before today counts as a child, and anyone
+                ' born earlier counts as an adult. Both branches share the single @dateStr parameter.
+                tempDate = DateAdd(DateInterval.Year, -(Me._maxAge + 1), Today).AddDays(1)
                 Dim searchDateKid As Date = tempDate.Date
                 If Me.Cbx_Category.SelectedIndex = 1 Then
                     'find kid
