@@ -34,7 +34,7 @@ Public Class FrmPersonsDuplicates
             End Using
 
         Catch ex As Exception
-            ' Ignore
+            ExceptionForm.ShowDialog(Me, ex, "FrmPersonsDuplicates.Load", "Error", "")
         End Try
 
     End Sub
@@ -89,8 +89,9 @@ Public Class FrmPersonsDuplicates
         ' The quick view opens only for a person with a positive PersonId.
         If selPerson Is Nothing OrElse selPerson.PersonId <= 0 Then Return
 
-        Dim newPopup As FrmPersonQuickView = New Support.Forms.FrmPersonQuickView(selPerson)
-        newPopup.ShowDialog()
+        Using newPopup As FrmPersonQuickView = New Support.Forms.FrmPersonQuickView(selPerson)
+            newPopup.ShowDialog()
+        End Using
 
     End Sub
 
