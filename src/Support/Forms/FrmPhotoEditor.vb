@@ -114,7 +114,11 @@ Namespace Support.Forms
     ''' </summary>
     Private Sub Zoom1_EditValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Zoom1.EditValueChanged
       If _isLoaded AndAlso _masterImg IsNot Nothing Then
+        Dim oldImg As Image = PbMain.Image
         PbMain.Image = ResizeImage(_masterImg, _zoomSizes(Zoom1.Value).Width, _zoomSizes(Zoom1.Value).Height)
+        If oldImg IsNot Nothing Then
+          oldImg.Dispose()
+        End If
         _isKeyDown = False
         PbMain.Invalidate()
       End If
@@ -215,8 +219,11 @@ Namespace Support.Forms
         Using _UI As New HourglassHelper
           ' Sets _zoomValue back to the middle step, 10, which the resize below reads.
           ResetZoom()
-          Using fs As New FileStream(imgLocation, FileMode.Open)
-            _masterImg = Image.FromStream(fs)
+          Using fs As New FileStream(imgLocation, FileMode.Open, FileAccess.Read)
+            Using srcImg As Image = Image.FromStream(fs)
+              _masterImg = New Bitmap(srcImg)
+              _masterImg.SetResolution(srcImg.HorizontalResolution, srcImg.VerticalResolution)
+            End Using
             _zoomSizes = GetZoomSizes(_masterImg, ZOOM_INC)
             PbMain.Image = ResizeImage(_masterImg, _zoomSizes(_zoomValue).Width, _zoomSizes(_zoomValue).Height)
             _isLoading = False
@@ -239,14 +246,15 @@ Namespace Support.Forms
           Using _ui As New HourglassHelper
             Using bmp As New Bitmap(PbMain.Image)
               Dim destRectangle As RectangleF = bmp.GetBounds(GraphicsUnit.Pixel)
-              destRectangle.X = _prvBoxLeft
-              destRectangle.Y = _prvBoxTop
+              destRectangle.X = Math.Max(0, Math.Min(_prvBoxLeft, bmp.Width - PREVIEWWIDTH))
+              destRectangle.Y = Math.Max(0, Math.Min(_prvBoxTop, bmp.Height - PREVIEWHEIGHT))
               destRectangle.Width = PREVIEWWIDTH
               destRectangle.Height = PREVIEWHEIGHT
               Using b As New Bitmap(PREVIEWWIDTH, PREVIEWHEIGHT, bmp.PixelFormat)
-                Dim g As Graphics = Drawing.Graphics.FromImage(b)
-                PbMain.Invalidate()
-                g.DrawImage(bmp, 0, 0, destRectangle, GraphicsUnit.Pixel)
+                Using g As Graphics = Drawing.Graphics.FromImage(b)
+                  PbMain.Invalidate()
+                  g.DrawImage(bmp, 0, 0, destRectangle, GraphicsUnit.Pixel)
+                End Using
                 ' Copied because b is disposed when the Using ends. The form's Dispose disposes
                 ' _previewImage, so callers must copy PreviewImage before disposing the form.
                 _previewImage = New Bitmap(b)
@@ -477,9 +485,10 @@ Namespace Support.Forms
         Using bmPhoto As New Bitmap(width, height, PixelFormat.Format24bppRgb)
           bmPhoto.SetResolution(imgPhoto.HorizontalResolution, imgPhoto.VerticalResolution)
 
-          Dim grPhoto As Graphics = Graphics.FromImage(bmPhoto)
+          Using grPhoto As Graphics = Graphics.FromImage(bmPhoto)
 
-          grPhoto.DrawImage(imgPhoto, New Rectangle(destX, destY, destWidth, destHeight), New Rectangle(sourceX, sourceY, sourceWidth, sourceHeight), GraphicsUnit.Pixel)
+            grPhoto.DrawImage(imgPhoto, New Rectangle(destX, destY, destWidth, destHeight), New Rectangle(sourceX, sourceY, sourceWidth, sourceHeight), GraphicsUnit.Pixel)
+          End Using
           ' Returns a copy because bmPhoto is disposed when the Using ends.
           Return New Bitmap(bmPhoto)
         End Using
