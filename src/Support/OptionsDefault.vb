@@ -58,7 +58,7 @@ Namespace Support
                 ' description and raise no notice.
                 If value.Equals(_description) = False Then
                     _description = value
-                    NotifyPropertyChanged("[Description]")
+                    NotifyPropertyChanged("Description")
                 End If
             End Set
         End Property
