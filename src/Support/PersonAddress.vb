@@ -151,7 +151,7 @@ Namespace Support
             Set(value As Boolean)
                 If Not value.Equals(_isMailing) Then
                     _isMailing = value
-                    NotifyPropertyChanged("isMailing")
+                    NotifyPropertyChanged("IsMailing")
                 End If
             End Set
         End Property
@@ -163,7 +163,7 @@ Namespace Support
             Set(value As Boolean)
                 If Not value.Equals(_isPrimaryPhysical) Then
                     _isPrimaryPhysical = value
-                    NotifyPropertyChanged("isPrimaryPhysical")
+                    NotifyPropertyChanged("IsPrimaryPhysical")
                 End If
             End Set
         End Property
