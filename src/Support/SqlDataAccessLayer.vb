@@ -45,7 +45,7 @@ Namespace Support
 		Private _disableSqlInjectionChecks As Boolean
 
 		Private _regExObj As Regex
-		Private Shared _callDurationBegin As DateTime
+		Private _callDurationBegin As DateTime
 		Private Const DEFAULT_COMMAND_TIMEOUT As Integer = 300 ' The default timeout is currently set to 5 minutes.
 		Private _hasFailoverPartner As Boolean = False
 		''' <summary>
@@ -62,10 +62,11 @@ Namespace Support
 		''' </summary>
 		Public Shared ReadOnly TraceSource As New TraceSource("DataAccessLayer")
 		''' <summary>
-		''' Shared by all instances. Prepare advances it once per call, and every trace line for
-		''' that call carries it.
+		''' Prepare sets it once per call from a counter shared by all instances, and every trace
+		''' line for that call carries it.
 		''' </summary>
-		Private Shared _eventId As Integer = 0
+		Private _eventId As Integer = 0
+		Private Shared _eventIdCounter As Integer = 0
 
 
 		''' <summary>
@@ -1200,17 +1201,19 @@ Namespace Support
 
 			' Check the command behavior enum.
 
-			If (Not [Enum].IsDefined(GetType(CommandBehavior), behavior)) Then
+			If ((behavior And Not (CommandBehavior.SingleResult Or CommandBehavior.SchemaOnly Or
+				CommandBehavior.KeyInfo Or CommandBehavior.SingleRow Or CommandBehavior.SequentialAccess Or
+				CommandBehavior.CloseConnection)) <> CommandBehavior.Default) Then
 				Throw New ArgumentOutOfRangeException()
 			End If
+
+			Dim reader As SqlDataReader = Nothing
 
 			Try
 
 				' Open connection and set parameters based on query in command.
 
 				Prepare("ExecuteReader")
-
-				Dim reader As SqlDataReader
 
 				' Execute the reader based on the passed in behavior value.
 
@@ -1228,9 +1231,10 @@ Namespace Support
 
 			Finally
 
-				' The connection is left open for every behavior except CloseConnection, so the
-				' reader can still be read.
-				If (behavior = CommandBehavior.CloseConnection) Then
+				' The connection is left open whenever a reader is returned, so the reader can
+				' still be read; with CloseConnection the reader closes it.
+				If (reader Is Nothing AndAlso
+					(behavior And CommandBehavior.CloseConnection) = CommandBehavior.CloseConnection) Then
 
 					' Close the connection (this may or may not close the connection
 					' based on the command behavior, it will only close it if the 
@@ -1584,8 +1588,8 @@ Namespace Support
 		''' </param>
 		Private Sub Prepare(executeType As String)
 
-			' The counter is not synchronized between threads.
-			_eventId += 1
+			' The shared counter is advanced atomically; the id is kept within 0 to 65535.
+			_eventId = Interlocked.Increment(_eventIdCounter) And &HFFFF
 
 			' EventID is an unsigned short in the database, but an integer in .NET.
 			If _eventId > 65535 Then
