@@ -432,7 +432,7 @@ Namespace Support.UI
             ' 1000, and an owner 900 wide gives 860.
             If frm.Owner.Bounds.Width >= desiredBestWidth Then
                 targetWidth = desiredBestWidth
-            ElseIf frm.Owner.Bounds.Width + 40 > sMinWidth Then
+            ElseIf frm.Owner.Bounds.Width - 40 > sMinWidth Then
                 targetWidth = frm.Owner.Bounds.Width - 40
             End If
             ' Owners 600 or less in height give 570. An owner 1000 high gives 960, and one 605
