@@ -1006,6 +1006,7 @@ Public NotInheritable Class GridViewHelper
                     mdt1.CancelEdit()
                     mdt2.CancelEdit()
                 End If
+                Throw
             Finally
                 gv.EndDataUpdate()
                 ' If the focused row is hidden after the update, it is scrolled into view.
@@ -1073,13 +1074,16 @@ Public NotInheritable Class GridViewHelper
         ' point.
         Dim hookKey As String = gridControl.TopLevelControl.Name & gridControl.Name
         ' Any earlier entry for this grid is dropped first, so a fresh hook is built and the
-        ' handlers below are attached on every call.
+        ' handlers below are attached again on every call, each only once.
         If _selectAllHookCache.ContainsKey(hookKey) Then _selectAllHookCache.Remove(hookKey)
         Dim selectAllHook As SelectAllHelperHook
         If _selectAllHookCache.ContainsKey(hookKey) = False Then
             selectAllHook = New SelectAllHelperHook()
+            RemoveHandler CType(targetColumn.View, GridView).CustomDrawColumnHeader, AddressOf GridViewHelper.Generic_CustomDrawColumnHeader
             AddHandler CType(targetColumn.View, GridView).CustomDrawColumnHeader, AddressOf GridViewHelper.Generic_CustomDrawColumnHeader
+            RemoveHandler gridControl.MouseUp, AddressOf GridViewHelper.Generic_CheckAll_MouseUp
             AddHandler gridControl.MouseUp, AddressOf GridViewHelper.Generic_CheckAll_MouseUp
+            RemoveHandler gridControl.HandleDestroyed, AddressOf Generic_CheckAll_HandleDestroyed
             AddHandler gridControl.HandleDestroyed, AddressOf Generic_CheckAll_HandleDestroyed
         Else
             selectAllHook = _selectAllHookCache(hookKey)
@@ -1098,6 +1102,7 @@ Public NotInheritable Class GridViewHelper
 
         ' Keep separate event handler for checkedit as we don't need to
         ' mimic 2 clicks (one from mouse-up, other from here) for doing select all
+        RemoveHandler checkEdit.CheckedChanged, AddressOf Generic_CheckAll_CheckChanged
         AddHandler checkEdit.CheckedChanged, AddressOf Generic_CheckAll_CheckChanged
 
         ' Set the column, delegate and check edit references in the hook
@@ -1142,7 +1147,8 @@ Public NotInheritable Class GridViewHelper
         Dim hookKey As String = control.TopLevelControl.Name & control.Name
 
         ' Select all with the new check state
-        Dim selectAllHook As SelectAllHelperHook = _selectAllHookCache(hookKey)
+        Dim selectAllHook As SelectAllHelperHook
+        If _selectAllHookCache.TryGetValue(hookKey, selectAllHook) = False Then Return
         ' The editor's new value goes to the focused-row delegate. The row is then posted, totals
         ' are recalculated, and the header is repainted so its checkbox reflects the detector's
         ' result.
@@ -1157,7 +1163,8 @@ Public NotInheritable Class GridViewHelper
     Private Shared Sub Generic_CheckAll_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
         Dim gridControl As GridControl = CType(sender, GridControl)
         Dim gridName As String = gridControl.TopLevelControl.Name & gridControl.Name
-        Dim selectAllHook As SelectAllHelperHook = _selectAllHookCache(gridName)
+        Dim selectAllHook As SelectAllHelperHook
+        If _selectAllHookCache.TryGetValue(gridName, selectAllHook) = False Then Return
         ' The current state is negated so that a click flips it. When the detector reports all
         ' rows checked, the toggle delegate is called with False.
         GridViewHelper.ProcessMouseUpForSelectAllHeaderClick(sender, e, selectAllHook.CheckAllColumn, selectAllHook.CheckEditBounds, selectAllHook.ToggleSelectAllDelegate, Not selectAllHook.DetectCheckAllCheckStateDelegate.Invoke)
