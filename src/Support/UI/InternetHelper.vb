@@ -77,9 +77,9 @@ Friend NotInheritable Class InternetHelper
             For Each key As String In formData.AllKeys
                 ' Builds key=value pairs joined by &. For example, keys a and b give "a=1&b=2"
                 ' once the trailing & is cut off below.
-                postDataString &= key & "=" & formData(key) & "&"
+                postDataString &= WebUtility.UrlEncode(key) & "=" & WebUtility.UrlEncode(formData(key)) & "&"
             Next
-            Dim postData As Byte() = Encoding.UTF8.GetBytes(postDataString.Substring(0, postDataString.Length - 1))
+            Dim postData As Byte() = Encoding.UTF8.GetBytes(postDataString.Substring(0, Math.Max(postDataString.Length - 1, 0)))
             request.ContentLength = postData.Length
 
             Dim requestStream As Stream = request.GetRequestStream()
@@ -91,15 +91,26 @@ Friend NotInheritable Class InternetHelper
         If Not String.IsNullOrEmpty(response.Headers("Set-Cookie")) Then
             Dim setCookie As String = response.Headers("Set-Cookie")
             _cookieId = setCookie
-            ' Only the last comma-separated entry is kept, e.g. "a=1,b=2" stores "b=2".
+            ' Only the last comma-separated entry that starts with a name=value pair is kept,
+            ' e.g. "a=1,b=2" stores "b=2".
             If setCookie.Contains(",") Then
                 Dim cookie As String() = setCookie.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
-                _cookieId = cookie(cookie.Length - 1)
+                For i As Integer = cookie.Length - 1 To 0 Step -1
+                    If cookie(i).Split(";"c)(0).Contains("=") Then
+                        _cookieId = cookie(i)
+                        Exit For
+                    End If
+                Next
             End If
         End If
         ' Runs after the cookie is stored, so the session cookie is kept even when the server
         ' reports an error.
-        CheckResponseHeaders(response.Headers)
+        Try
+            CheckResponseHeaders(response.Headers)
+        Catch
+            response.Close()
+            Throw
+        End Try
 
         Return response
     End Function
