@@ -800,7 +800,7 @@ Namespace Support.UI
         ''' </summary>
         Private Shared Function GetAcceptedSkins() As List(Of String)
             'update this list when you create support for a new skin.
-            Dim acceptedSkins As New List(Of String) From {"Caramel", "iMaginary", "Lilian", "Money Twins", "The Asphalt World", "Black", "Blue", "Coffee", "Liquid Sky", "London Liquid Sky", "Glass Oceans", "Stardust", "Xmas 2008 Blue", "Valentine", "McSkin", "Office 2007 Blue", "Office 2007 Black", "Office 2007 Silver", "Office 2007 Green", "Office 2007 Pink", "Summer 2008", "Springtime", "Foggy", "Seven", "Seven Classic", "Office 2010 Blue", "Office 2010 Black", "Office 2010 Silver"}
+            Dim acceptedSkins As New List(Of String) From {"Caramel", "iMaginary", "Lilian", "Money Twins", "The Asphalt World", "Black", "Blue", "Coffee", "Liquid Sky", "London Liquid Sky", "DevExpress Style", "Glass Oceans", "Stardust", "Xmas 2008 Blue", "Valentine", "McSkin", "Office 2007 Blue", "Office 2007 Black", "Office 2007 Silver", "Office 2007 Green", "Office 2007 Pink", "Pumpkin", "Summer 2008", "Dark Side", "Springtime", "Foggy", "Seven", "Seven Classic", "Darkroom", "High Contrast", "Sharp", "Sharp Plus", "Office 2010 Blue", "Office 2010 Black", "Office 2010 Silver"}
             ' Sort uses the default string comparer, which is culture-sensitive. "iMaginary"
             ' therefore lands between "Glass Oceans" and "Lilian", not after all the capitalised
             ' names as an ordinal sort would place it. Sorting does not change the result of
