@@ -268,7 +268,7 @@ Public NotInheritable Class UserDefinedData
                     End If
 
                 Case "dat"
-                    bResult = (DatValue = oCompareTo.DatValue)
+                    bResult = bResult AndAlso (DatValue = oCompareTo.DatValue)
 
                 Case "dec"
                     If DecValue IsNot Nothing And oCompareTo.DecValue IsNot Nothing Then
@@ -287,7 +287,7 @@ Public NotInheritable Class UserDefinedData
                             bResult = False
                         End If
                     Else
-                        If Not (IsNothing(TxtValue) Or IsNothing(oCompareTo.TxtValue)) Then
+                        If IsNothing(TxtValue) <> IsNothing(oCompareTo.TxtValue) Then
                             bResult = False
                         End If
                     End If
