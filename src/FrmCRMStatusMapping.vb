@@ -232,7 +232,7 @@ Public Class FrmCRMStatusMapping
             Dim Min As Integer = ex.Message.IndexOf("(crmError)") + 10
             Dim Max As Integer = ex.Message.IndexOf("(crmError)", Min) - 1
             If (Min >= 0) AndAlso (Max > 0) AndAlso (Max > Min) Then
-                XtraMessageBox.Show(Me.LookAndFeel, ex.Message.Substring(Min, Max - Min), "CRM Statuses", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                XtraMessageBox.Show(Me.LookAndFeel, ex.Message.Substring(Min, Max - Min + 1), "CRM Statuses", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 ExceptionForm.ShowDialog(Me, ex, "BtnDownLoadCRMStatuses_Click", "CRM Locations", "")
             End If

@@ -252,7 +252,7 @@ Partial Friend NotInheritable Class FrmWaitlistEnrollment
             Dim startIndex As Integer = soap.Message.IndexOf("(crmError)") + 10
             Dim endIndex As Integer = soap.Message.IndexOf("(crmError)", startIndex) - 1
             If startIndex >= 0 AndAlso endIndex > 0 AndAlso endIndex > startIndex Then
-                Dim msg As String = soap.Message.Substring(startIndex, endIndex - startIndex)
+                Dim msg As String = soap.Message.Substring(startIndex, endIndex - startIndex + 1)
                 XtraMessageBox.Show(Me.LookAndFeel, msg, String.Format("{0}", "TelmeTia"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 ExceptionForm.ShowDialog(Me, soap, "FrmWaitListSchoolMaintenance_Load", "Error Loading Screen", String.Format("Closing Screen due to {2} error.{0}{0}Error Message: {1}", vbCrLf, soap.Message, "TelmeTia"))
