@@ -170,8 +170,7 @@ Public Class CRMStatusMappingItem
 
     ''' <summary>
     ''' Two items are equal when the id, CRM status and reason match. EnrollmentStatusTID and
-    ''' ZalnevelEnrollmentStatus are not compared. An object of another type throws
-    ''' InvalidCastException instead of returning False.
+    ''' ZalnevelEnrollmentStatus are not compared. An object of another type returns False.
     ''' </summary>
     Public Overrides Function Equals(obj As Object) As Boolean
         If obj Is Nothing Then
@@ -179,7 +178,7 @@ Public Class CRMStatusMappingItem
         End If
 
         If TypeOf obj Is CRMStatusMappingItem = False Then
-            Throw New InvalidCastException
+            Return False
         End If
 
         Dim x As CRMStatusMappingItem = CType(obj, CRMStatusMappingItem)

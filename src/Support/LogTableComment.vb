@@ -86,11 +86,11 @@ Namespace Support
 
         ''' <summary>
         ''' Equality looks at the comment alone, so two entries with different ids but the same text
-        ''' are equal. An argument of another type throws instead of returning False.
+        ''' are equal. An argument of another type returns False.
         ''' </summary>
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             If obj Is Nothing Then Return False
-            If TypeOf obj Is LogTableComment = False Then Throw New InvalidCastException
+            If TypeOf obj Is LogTableComment = False Then Return False
             Dim p As LogTableComment = DirectCast(obj, LogTableComment)
             Return Comment = p.Comment
         End Function

@@ -207,12 +207,11 @@ Namespace Support
         End Sub
 
         ''' <summary>
-        ''' All five values must match. An argument of another type throws instead of returning
-        ''' False.
+        ''' All five values must match. An argument of another type returns False.
         ''' </summary>
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             If obj Is Nothing Then Return False
-            If TypeOf obj Is OptionsDefault = False Then Throw New InvalidCastException
+            If TypeOf obj Is OptionsDefault = False Then Return False
             Dim p As OptionsDefault = DirectCast(obj, OptionsDefault)
             Return OptionsDefaultId = p.OptionsDefaultId AndAlso _
             Description = p.Description AndAlso _

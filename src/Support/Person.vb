@@ -1147,8 +1147,8 @@ Namespace Support
 				Return False
 			Else
 				If Not TypeOf obj Is Person Then
-					' An argument that is not a Person throws rather than returning False.
-					Throw New InvalidCastException
+					' An argument that is not a Person returns False.
+					Return False
 				End If
 
 				Dim compare As Person = CType(obj, Person)

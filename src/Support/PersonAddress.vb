@@ -420,8 +420,7 @@ Namespace Support
 
         ''' <summary>
         ''' Every field counts, the key included, and any difference falls through to the default
-        ''' False. A non-null object of another type throws InvalidCastException instead of
-        ''' returning False. VB string = treats Nothing and "" as equal.
+        ''' False. A non-null object of another type returns False. VB string = treats Nothing and "" as equal.
         ''' </summary>
         Public Overrides Function Equals(obj As Object) As Boolean
             If obj Is Nothing Then Return False
@@ -442,7 +441,7 @@ Namespace Support
                     Return True
                 End If
             Else
-                Throw New InvalidCastException
+                Return False
             End If
         End Function
 

@@ -279,7 +279,7 @@ Namespace Support
 
         ''' <summary>
         ''' All fields count, the key included, and a mismatch returns the default False. Another
-        ''' type throws rather than returning False. Strings compare with VB =, so Nothing equals
+        ''' type returns False. Strings compare with VB =, so Nothing equals
         ''' "".
         ''' </summary>
         Public Overrides Function Equals(obj As Object) As Boolean
@@ -297,7 +297,7 @@ Namespace Support
                     Return True
                 End If
             Else
-                Throw New InvalidCastException
+                Return False
             End If
         End Function
 

@@ -504,12 +504,12 @@ Public NotInheritable Class School
     '#################################################################################################################################
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
-        ' Nothing returns False, but an object of another type throws instead of returning False.
+        ' Nothing and an object of another type return False.
         If obj Is Nothing Then
             Return False
         End If
         If Not TypeOf obj Is School Then
-            Throw New InvalidCastException
+            Return False
         End If
         Dim compareObject As School = CType(obj, School)
         ' RegionName, MTMealIDs and MTMealAbbs take no part in the comparison. String fields use

@@ -191,8 +191,8 @@ Namespace Support
 		Public Overrides Function Equals(ByVal obj As [Object]) As Boolean
 		  If obj Is Nothing Then Return False
 
-		  ' Comparing with any other type throws instead of returning False.
-		  If (Not TypeOf (obj) Is TrackingData) Then Throw New InvalidCastException()
+		  ' Comparing with any other type returns False.
+		  If (Not TypeOf (obj) Is TrackingData) Then Return False
 
 		  Dim data As TrackingData = CType(obj, TrackingData)
 

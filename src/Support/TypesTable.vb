@@ -345,8 +345,7 @@ Namespace Support
         End Sub
 
         ''' <summary>
-        ''' Equality compares every field, not only the key. A non-TypesTable argument throws
-        ''' InvalidCastException instead of returning False.
+        ''' Equality compares every field, not only the key. A non-TypesTable argument returns False.
         ''' </summary>
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             If obj Is Nothing Then
@@ -354,7 +353,7 @@ Namespace Support
             End If
 
             If Not TypeOf obj Is TypesTable Then
-                Throw New System.InvalidCastException()
+                Return False
             End If
 
             Dim e As TypesTable = CType(obj, TypesTable)

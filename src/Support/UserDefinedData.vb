@@ -242,7 +242,7 @@ Public NotInheritable Class UserDefinedData
         If obj Is Nothing Then
             Return False
         Else
-            If TypeOf obj Is UserDefinedData = False Then Throw New InvalidCastException()
+            If TypeOf obj Is UserDefinedData = False Then Return False
 
             Dim oCompareTo As UserDefinedData = CType(obj, UserDefinedData)
             ' The identity fields are compared first. A DataClass other than the four cases below

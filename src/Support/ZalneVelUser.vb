@@ -297,7 +297,7 @@ Namespace Support
 
         ''' <summary>
         ''' Only the user fields are compared, so the name fields do not affect equality. Another
-        ''' type throws InvalidCastException.
+        ''' type returns False.
         ''' </summary>
         Public Overrides Function Equals(obj As Object) As Boolean
             If obj Is Nothing Then Return False
@@ -314,7 +314,7 @@ Namespace Support
                     Return True
                 End If
             Else
-                Throw New InvalidCastException
+                Return False
             End If
         End Function
 

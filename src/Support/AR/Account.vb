@@ -763,7 +763,7 @@ Namespace Support.AR
 
         ''' <summary>
         ''' Only scalar fields are compared, so accounts with different payors can be equal.
-        ''' Comparing with a non-Account throws instead of returning False.
+        ''' Comparing with a non-Account returns False.
         ''' </summary>
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             If obj Is Nothing Then
@@ -771,7 +771,7 @@ Namespace Support.AR
             End If
 
             If Not TypeOf (obj) Is Account Then
-                Throw New InvalidCastException()
+                Return False
             End If
 
             Dim accountToCompare As Account = DirectCast(obj, Account)

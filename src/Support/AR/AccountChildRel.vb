@@ -143,14 +143,13 @@ Namespace Support.AR
 		End Sub
 
 		''' <summary>
-		''' Equal only when the id and both keys match. A non-null object of any other type throws
-		''' InvalidCastException instead of returning False.
+		''' Equal only when the id and both keys match. A non-null object of any other type returns False.
 		''' </summary>
 		Public Overrides Function Equals(ByVal obj As Object) As Boolean
 			If obj Is Nothing Then Return False
 
 			If Not TypeOf obj Is AccountChildRel Then
-				Throw New InvalidCastException
+				Return False
 			End If
 
 			Dim compareTo As AccountChildRel = CType(obj, AccountChildRel)

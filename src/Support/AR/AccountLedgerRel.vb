@@ -136,13 +136,13 @@ Namespace Support.AR
 
         ''' <summary>
         ''' Equal only when the id, account, agency and type id all match. A non-null object of
-        ''' another type throws InvalidCastException.
+        ''' another type returns False.
         ''' </summary>
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             If obj Is Nothing Then Return False
 
             If Not TypeOf obj Is AccountLedgerRel Then
-                Throw New InvalidCastException
+                Return False
             End If
 
             Dim compareTo As AccountLedgerRel = CType(obj, AccountLedgerRel)

@@ -145,13 +145,13 @@ Namespace Support.AR
 
         ''' <summary>
         ''' SortOrder is part of equality, so two links to the same payer differ once their order
-        ''' differs. A non-null object of another type throws InvalidCastException.
+        ''' differs. A non-null object of another type returns False.
         ''' </summary>
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             If obj Is Nothing Then Return False
 
             If Not TypeOf obj Is AccountPayorRel Then
-                Throw New InvalidCastException
+                Return False
             End If
 
             Dim compareTo As AccountPayorRel = CType(obj, AccountPayorRel)

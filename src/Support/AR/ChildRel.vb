@@ -228,13 +228,13 @@ Namespace Support.AR
 
         ''' <summary>
         ''' Compares the nine stored fields and ignores name and photo. A non-null object of another
-        ''' type throws InvalidCastException.
+        ''' type returns False.
         ''' </summary>
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             If obj Is Nothing Then Return False
 
             If Not TypeOf obj Is ChildRel Then
-                Throw New InvalidCastException
+                Return False
             End If
 
             Dim compareTo As ChildRel = CType(obj, ChildRel)

@@ -403,8 +403,7 @@ Namespace Support.AR
         End Sub
 
         ''' <summary>
-        ''' Compares all five ids. An object of another type throws InvalidCastException instead of
-        ''' returning False.
+        ''' Compares all five ids. An object of another type returns False.
         ''' </summary>
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
             If obj Is Nothing Then Return False
@@ -418,7 +417,7 @@ Namespace Support.AR
                  AndAlso FoodStatusId = objAsChildSchool.FoodStatusId _
                  AndAlso PrimaryWorkAreaId = objAsChildSchool.PrimaryWorkAreaId
             Else
-                Throw New InvalidCastException
+                Return False
             End If
         End Function
 

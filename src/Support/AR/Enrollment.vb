@@ -251,9 +251,9 @@ Namespace Support.AR
 
 		Public Overrides Function Equals(ByVal obj As Object) As Boolean
 			If (obj Is Nothing) Then Return False
-			' Passing a non-Enrollment throws instead of returning False. Only the five persisted
+			' Passing a non-Enrollment returns False. Only the five persisted
 			' fields are compared.
-			If (Not TypeOf obj Is Enrollment) Then Throw New InvalidCastException()
+			If (Not TypeOf obj Is Enrollment) Then Return False
 			Dim target As Enrollment = DirectCast(obj, Enrollment)
 
 			Return (Me.EnrollmentId = target.EnrollmentId _

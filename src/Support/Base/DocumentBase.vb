@@ -164,11 +164,11 @@ Namespace Support.Base
 		End Sub
 
 		''' <summary>
-		''' Equal when id, owner and bytes match; another type throws like the other data classes.
+		''' Equal when id, owner and bytes match; another type returns False like the other data classes.
 		''' </summary>
 		Public Overrides Function Equals(ByVal obj As Object) As Boolean
 			If obj Is Nothing Then Return False
-			If Not TypeOf obj Is DocumentBase Then Throw New InvalidCastException
+			If Not TypeOf obj Is DocumentBase Then Return False
 			Dim other As DocumentBase = DirectCast(obj, DocumentBase)
 			Return DocumentId = other.DocumentId AndAlso OwnerId = other.OwnerId AndAlso
 			  DatabaseHelper.CompareByteArrays(Document, other.Document)

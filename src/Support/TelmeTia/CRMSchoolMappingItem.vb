@@ -176,7 +176,7 @@ Namespace Support.TelmeTia
 
     ''' <summary>
     ''' Two mappings are equal when both school and location ids match. Comparing with another type
-    ''' throws InvalidCastException instead of returning False.
+    ''' returns False.
     ''' </summary>
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
       If obj Is Nothing Then
@@ -184,7 +184,7 @@ Namespace Support.TelmeTia
       End If
 
       If Not TypeOf obj Is CRMSchoolMappingItem Then
-        Throw New InvalidCastException
+        Return False
       End If
 
       Dim myObj As CRMSchoolMappingItem = DirectCast(obj, CRMSchoolMappingItem)
