@@ -109,7 +109,7 @@ Namespace Support
                 If value Is Nothing Then Throw New ArgumentNullException
                 If Not value.Equals(_username) Then
                     _username = value
-                    NotifyPropertyChanged("UserName")
+                    NotifyPropertyChanged("Username")
                 End If
             End Set
         End Property
