@@ -49,7 +49,6 @@ Namespace Support.AR
 
 			Return returnEnrollment
 		End Function
-        '26326 OWL 
         Public Shared Function OWLLoad(childSchoolId As Integer, targetDate As DateTime, Optional ByRef existingTransaction As SqlTransaction = Nothing) As Enrollment
 			' Same selection as Load, but the read runs on the caller's transaction.
 			Dim returnEnrollment As Enrollment = Nothing
@@ -121,7 +120,6 @@ Namespace Support.AR
 
 			Return returnValue
 		End Function
-        '26326 OWL
 
         Public Function OWLSaveBatchItem(ByRef dal As SqlDataAccessLayer) As Boolean
 			Dim returnValue As Boolean = False

@@ -413,12 +413,10 @@ Public NotInheritable Class GridViewHelper
         ' detail views.
         view.VertScrollVisibility = ScrollVisibility.Always
 
-        ' ADDED 8/3/2009 Bug # 14131
         view.OptionsBehavior.AutoSelectAllInEditor = False
 
-        ' ADDED 4/24/2014 Fix for the bug occurring in the Data Classes screen
+        ' Row values are not cached while a row is being updated.
         view.OptionsBehavior.CacheValuesOnRowUpdating = DevExpress.Data.CacheRowValuesMode.Disabled
-        ' END 4/24/2014 
 
         ' Modifications to the Customization
         view.OptionsCustomization.AllowColumnMoving = False
@@ -548,9 +546,6 @@ Public NotInheritable Class GridViewHelper
     ''' </summary>
     ''' <param name="sender">Grid view that owns the record</param>
     ''' <param name="e">Event arguments that match the cell that has changed</param>
-    ''' <remarks>
-    ''' Modified 3/4/09 Bug # 13980
-    ''' </remarks>
     Public Shared Sub GenericCellValueChanging(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs)
         ' Enables the button directly on a cell change, without calling the form's dirty-check
         ' delegate. The grid must still have a top-level control, or the name lookup throws.
@@ -996,7 +991,7 @@ Public NotInheritable Class GridViewHelper
                 moving.SortOrder = passing.SortOrder
                 passing.SortOrder = swap
 
-                ' Fix for bug #7179 - If the Moving row is not saved to the database, it should not save passing row as well to the database.
+                ' If the Moving row is not saved to the database, it should not save passing row as well to the database.
                 If beginEdited = True Then
                     mdt1.EndEdit()
                     mdt2.EndEdit()

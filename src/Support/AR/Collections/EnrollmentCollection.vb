@@ -47,7 +47,6 @@ Namespace Support.AR.Collections
 
 			Return returnObject
 		End Function
-        '26326 OWL Save
         Public Shared Function LoadOWLByChildSchoolID(childSchoolId As Integer, Optional ByRef existingTransaction As SqlTransaction = Nothing) As EnrollmentCollection
 			' Same procedure and mapping as LoadByChildSchoolID. The only difference is that the
 			' caller's transaction is passed to CreateConnection, so OWLLoad can read inside a
