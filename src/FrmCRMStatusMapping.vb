@@ -227,12 +227,12 @@ Public Class FrmCRMStatusMapping
             Cursor = Cursors.Default
             ' The service wraps its user-facing text between two "(crmError)" markers, and the
             ' offset of 10 skips the first marker. If no marker is present, IndexOf gives -1, so
-            ' Min is 9 and Max is -2. The check below then fails and the full exception dialog is
+            ' startIndex is 9 and endIndex is -2. The check below then fails and the full exception dialog is
             ' shown instead.
-            Dim Min As Integer = ex.Message.IndexOf("(crmError)") + 10
-            Dim Max As Integer = ex.Message.IndexOf("(crmError)", Min) - 1
-            If (Min >= 0) AndAlso (Max > 0) AndAlso (Max > Min) Then
-                XtraMessageBox.Show(Me.LookAndFeel, ex.Message.Substring(Min, Max - Min + 1), "CRM Statuses", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Dim startIndex As Integer = ex.Message.IndexOf("(crmError)") + 10
+            Dim endIndex As Integer = ex.Message.IndexOf("(crmError)", startIndex) - 1
+            If (startIndex >= 0) AndAlso (endIndex > 0) AndAlso (endIndex > startIndex) Then
+                XtraMessageBox.Show(Me.LookAndFeel, ex.Message.Substring(startIndex, endIndex - startIndex + 1), "CRM Statuses", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 ExceptionForm.ShowDialog(Me, ex, "BtnDownLoadCRMStatuses_Click", "CRM Locations", "")
             End If

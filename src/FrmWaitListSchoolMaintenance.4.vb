@@ -50,7 +50,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
             Dim qaString As String
             Dim childList As New List(Of WaitlistChild)
             Dim m As DataRowView = CType(GV_Child.GetRow(GV_Child.FocusedRowHandle), DataRowView)
-            Dim professionalID As String
+            Dim sponsorCrmInfo As String
             Dim wc As WaitlistChild
             Dim comment As String
             ' When the focused child is already imported, the sponsor is still taken from the
@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
             ' A sponsor missing from the dictionary shows a message rather than throwing.
             If _sponsorDict.ContainsKey(_activeEnrollmentSponsor) = True Then
                 Dim sponsor As Person = Me.ConvertSponsorToPerson(_sponsorDict, _activeEnrollmentSponsor)
-                professionalID = DirectCast(_sponsorDict(_activeEnrollmentSponsor)("CRMInfo"), String)
+                sponsorCrmInfo = DirectCast(_sponsorDict(_activeEnrollmentSponsor)("CRMInfo"), String)
 
                 Dim secondSponsor As Person = Nothing
                 If _secondSponsorDict.ContainsKey(_activeEnrollmentSponsor) = True Then
@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
                         comment = DirectCast(_workDs.Tables("Child").Rows(j)("Comment"), String)
                         ' The sponsor's CRMInfo is passed as the parent text, and the sibling's
                         ' own CRMInfo as the child text.
-                        qaString = BuildQaCrmString(comment, professionalID, DirectCast(_workDs.Tables("Child").Rows(j)("CRMInfo"), String))
+                        qaString = BuildQaCrmString(comment, sponsorCrmInfo, DirectCast(_workDs.Tables("Child").Rows(j)("CRMInfo"), String))
                         wc.QAString = qaString
                         childList.Add(wc)
                     End If
@@ -358,7 +358,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
 
             Dim sponsorId As Integer
             Dim sponsorRow As DataRow
-            Dim dobTxt As Date
+            Dim sponsorDob As Date
 
             ' Only rows the grid currently shows are exported, in display order.
             For i As Integer = 0 To GV_Child.RowCount - 1
@@ -382,8 +382,8 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
                 ' The sponsor DOB is handled as text. A parsable date in year 1900 counts as no
                 ' DOB, and other dates are exported as the original string without reformatting.
                 If IsDate(sponsorRow.Item("DOB")) = True Then
-                    dobTxt = Date.Parse(CType(sponsorRow.Item("DOB"), String))
-                    If dobTxt.Year = 1900 Then
+                    sponsorDob = Date.Parse(CType(sponsorRow.Item("DOB"), String))
+                    If sponsorDob.Year = 1900 Then
                         child.DOB = ""
                     Else
                         child.DOB = DirectCast(sponsorRow.Item("DOB"), String)

@@ -789,19 +789,19 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
     Private Function IncludeFamily(family As CRMPendingExport, statusToExclude As String) As Boolean
         Dim childCount As Integer = family.Children.Count
 
-        Dim localVerifiedCount As Integer = 0
+        Dim excludedCount As Integer = 0
 
         ' At least one child's name in the default family is present in Zalnevel
         ' This could be due to a family being split into two families
         For Each child In family.Children
             If child.Status.Values.Name.Contains(statusToExclude) Then
-                localVerifiedCount += 1
+                excludedCount += 1
             Else
                 Return True
             End If
         Next
 
-        If localVerifiedCount <> childCount Then
+        If excludedCount <> childCount Then
             Return True
         Else
             Return False

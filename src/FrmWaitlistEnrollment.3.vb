@@ -179,17 +179,17 @@ Partial Friend NotInheritable Class FrmWaitlistEnrollment
                     ' enroll twice.
                     LoadAccount(_originalSchoolID)
                     AccountComboReset()
-                    ' af counts the items before the one whose text equals the upper-cased new
+                    ' matchIndex counts the items before the one whose text equals the upper-cased new
                     ' key.
-                    Dim af As Integer = 0
+                    Dim matchIndex As Integer = 0
                     For Each o As BasicItem In Me.CBEAccountKey.Properties.Items
                         If String.Compare(o.ItemText, Me.TEAccountKey.Text.Trim().ToUpper(), False) = 0 Then
                             Exit For
                         End If
-                        af = af + 1
+                        matchIndex = matchIndex + 1
                     Next
                     If Me.CBEAccountKey.Properties.Items.Count > 0 Then
-                        Me.CBEAccountKey.SelectedIndex = af
+                        Me.CBEAccountKey.SelectedIndex = matchIndex
                     End If
                     Me.RGAccountKey.SelectedIndex = 1
                     Me.CBEAccountKey.Visible = True

@@ -278,17 +278,17 @@ Public NotInheritable Class DatabaseHelper
 	Friend Shared Function ReadBytes(ByVal dataReader As SqlDataReader, ByVal ordinal As Integer) As Byte()
 		If dataReader Is Nothing Then Throw New ArgumentNullException("dataReader")
 
-		Dim uniqueID() As Byte = Nothing
+		Dim bytes() As Byte = Nothing
 
 		If dataReader.IsDBNull(ordinal) = False Then
 			' Calling GetBytes with a null buffer returns the total length, which sizes the array
 			' before the real read. A zero-length value gives an empty array, and NULL gives
 			' Nothing.
-			uniqueID = New Byte(Convert.ToInt32(dataReader.GetBytes(ordinal, 0, Nothing, 0, 0)) - 1) {}
-			dataReader.GetBytes(ordinal, 0, uniqueID, 0, uniqueID.Length)
+			bytes = New Byte(Convert.ToInt32(dataReader.GetBytes(ordinal, 0, Nothing, 0, 0)) - 1) {}
+			dataReader.GetBytes(ordinal, 0, bytes, 0, bytes.Length)
 		End If
 
-		Return uniqueID
+		Return bytes
 	End Function
 
 	Friend Shared Function CompareByteArrays(ByVal aryA() As Byte, ByVal aryB() As Byte) As Boolean

@@ -17,7 +17,7 @@ Namespace Support
 			Try
 				If (Not trackingDataReader Is Nothing) Then
 
-					Dim Observation As String = String.Empty, TrackingItem As String, TrackingExplanation As String
+					Dim previousItem As String = String.Empty, TrackingItem As String, TrackingExplanation As String
 
 					While trackingDataReader.Read()
 						' The last two columns are used whatever the column count, read as item
@@ -27,8 +27,8 @@ Namespace Support
 
 						' A heading is written only when the item changes, so rows must arrive
 						' sorted by item. Otherwise the same heading repeats.
-						If (TrackingItem <> Observation) Then
-							Observation = TrackingItem
+						If (TrackingItem <> previousItem) Then
+							previousItem = TrackingItem
 							formattedTrackingData &= TrackingItem & Environment.NewLine
 						End If
 						formattedTrackingData &= "     " & TrackingExplanation & Environment.NewLine

@@ -340,23 +340,23 @@ Namespace Support.Base
 					.AddParameter(String.Format("@{0}", _
 					  PrimaryKeyFieldName), _
 					  PrimaryKey)
-					Using Reader As DataTable = .ExecuteDataTable()
+					Using table As DataTable = .ExecuteDataTable()
 						' Only exactly one row is loaded. Zero or several rows leave every field
 						' as it was, without an error.
-						If (Not Reader Is Nothing) AndAlso (Reader.Rows.Count = 1) Then
-							TargetId = CType(Reader.Rows(0)(TargetIdFieldName), Int32)
+						If (Not table Is Nothing) AndAlso (table.Rows.Count = 1) Then
+							TargetId = CType(table.Rows(0)(TargetIdFieldName), Int32)
 
-							CommentDate = CType(Reader.Rows(0)("CommentDate"), DateTime)
-							OriginalDate = CType(Reader.Rows(0)("OriginalDate"), DateTime)
+							CommentDate = CType(table.Rows(0)("CommentDate"), DateTime)
+							OriginalDate = CType(table.Rows(0)("OriginalDate"), DateTime)
 							' Written to the field directly, so no PropertyChanged is raised for
 							' LogSheetTID. The other columns go through their setters and can
 							' raise events.
-							_logSheetTID = CType(Reader.Rows(0)("LogSheetTID"), Int32)
-							IsRestricted = CType(Reader.Rows(0)("IsRestricted"), Boolean)
+							_logSheetTID = CType(table.Rows(0)("LogSheetTID"), Int32)
+							IsRestricted = CType(table.Rows(0)("IsRestricted"), Boolean)
 							' A DBNull comment fails the cast. A real value is trimmed by the
 							' setter.
-							Comment = CType(Reader.Rows(0)("Comment"), String)
-							ZalneVelUserId = CType(Reader.Rows(0)("ZalneVelUserId"), Int32)
+							Comment = CType(table.Rows(0)("Comment"), String)
+							ZalneVelUserId = CType(table.Rows(0)("ZalneVelUserId"), Int32)
 						End If
 					End Using
 

@@ -521,7 +521,6 @@ Public NotInheritable Class PersonSearchCollection
                             For rowIndex As Integer = 0 To subTable.Rows.Count - 1
                                 nextPersonId = CInt(subTable.Rows(rowIndex)("PersonID"))
                                 If Not resultsDictionary.ContainsKey(nextPersonId) Then
-                                    Dim personDictionary As List(Of Person) = New List(Of Person)
                                     person = New Person()
                                     person.PersonId = nextPersonId
                                     person.FirstName = CType(subTable.Rows(rowIndex)("FirstName"), String)
@@ -534,7 +533,6 @@ Public NotInheritable Class PersonSearchCollection
                                     person.IdentificationNumber = CType(subTable.Rows(rowIndex)("IdentificationNumber"), String)
                                     person.Addresses = New PersonAddressCollection()
                                     person.PhoneNumbers = New PersonPhoneNumberCollection()
-                                    personDictionary.Add(person)
                                     resultsDictionary.Add(nextPersonId, person)
                                 Else
                                     person = resultsDictionary(nextPersonId)

@@ -144,7 +144,7 @@ Public NotInheritable Class ExceptionForm
 
             'See if we have a SQL exception, also look in the inner exceptions if 
             'we don't directly have an SQL exception. 
-            Dim notUsed As SmtpException = Nothing
+            Dim smtpex As SmtpException = Nothing
             Dim sqlex As SqlException = Nothing
 
             ' A direct SqlException or SmtpException is checked first. After that, the first one
@@ -154,7 +154,7 @@ Public NotInheritable Class ExceptionForm
             If TypeOf ex Is SqlException Then
                 sqlex = DirectCast(ex, SqlException)
             ElseIf TypeOf ex Is SmtpException Then
-                notUsed = DirectCast(ex, SmtpException)
+                smtpex = DirectCast(ex, SmtpException)
             ElseIf Not ex.InnerException Is Nothing AndAlso Not TypeOf ex Is DataAccessLayerException Then
                 Dim tmpException As Exception = ex.InnerException
                 While Not tmpException Is Nothing
@@ -163,7 +163,7 @@ Public NotInheritable Class ExceptionForm
                         Exit While
 
                     ElseIf TypeOf tmpException Is SmtpException Then
-                        notUsed = DirectCast(tmpException, SmtpException)
+                        smtpex = DirectCast(tmpException, SmtpException)
                         Exit While
                     End If
                     tmpException = tmpException.InnerException
@@ -191,7 +191,7 @@ Public NotInheritable Class ExceptionForm
                 Me.Text = "SQL Server Connectivity Issue"
                 btnClose.Text = "Go Back"
 
-            ElseIf Not notUsed Is Nothing Then
+            ElseIf Not smtpex Is Nothing Then
                 _message = ex.Message
                 Dim tmpException As Exception = ex.InnerException
                 While Not tmpException Is Nothing
@@ -201,7 +201,7 @@ Public NotInheritable Class ExceptionForm
                     tmpException = tmpException.InnerException
                 End While
 
-                Dim helpMessage As String = GetSmtpExceptionHelpMessage(notUsed)
+                Dim helpMessage As String = GetSmtpExceptionHelpMessage(smtpex)
                 lblHelp.Text = helpMessage
                 lblHelp.Visible = Not String.IsNullOrEmpty(helpMessage)
                 imgHelp.Visible = Not String.IsNullOrEmpty(helpMessage)

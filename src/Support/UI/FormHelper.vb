@@ -447,9 +447,9 @@ Namespace Support.UI
             frm.Size = New System.Drawing.Size(targetWidth, targetHeight)
             ' Centering reads frm.Bounds after the resize above, so the size must be applied
             ' first.
-            Dim targettop As Integer = (((frm.Owner.Bounds.Width - frm.Bounds.Width) \ 2) + frm.Owner.Left)
-            Dim targetleft As Integer = (((frm.Owner.Bounds.Height - frm.Bounds.Height) \ 2) + frm.Owner.Top)
-            frm.Location = New System.Drawing.Point(targettop, targetleft)
+            Dim targetLeft As Integer = (((frm.Owner.Bounds.Width - frm.Bounds.Width) \ 2) + frm.Owner.Left)
+            Dim targetTop As Integer = (((frm.Owner.Bounds.Height - frm.Bounds.Height) \ 2) + frm.Owner.Top)
+            frm.Location = New System.Drawing.Point(targetLeft, targetTop)
 
         End Sub
 
@@ -494,7 +494,7 @@ Namespace Support.UI
         Private Shared Function CreateFileToOpen(ByVal fileData As Byte()) As String
 
             Dim result As String = String.Empty
-            Dim fileName As String = System.Windows.Forms.Application.StartupPath
+            Dim startupFolder As String = System.Windows.Forms.Application.StartupPath
             Dim tempCount As Integer = 0
 
             ' Create file name temp file, never re-writing a file that is still open.
@@ -502,7 +502,7 @@ Namespace Support.UI
 
                 ' Names run temp0.pdf, temp1.pdf and so on in the startup folder. The first unused
                 ' name is taken, and earlier files stay on disk.
-                Dim testName As String = String.Format("{0}\temp{1}.pdf", fileName, tempCount)
+                Dim testName As String = String.Format("{0}\temp{1}.pdf", startupFolder, tempCount)
 
                 If Not System.IO.File.Exists(testName) Then
 

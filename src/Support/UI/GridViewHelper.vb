@@ -283,27 +283,27 @@ Public NotInheritable Class GridViewHelper
         ' Setup some notifications to the top level form when there are changes
         ' this call will allow you to track when the grid changes.
         Dim resetFormNameHookData As Boolean = False
-        Dim formName As XtraForm = Nothing
+        Dim hostForm As XtraForm = Nothing
         ' Only grids hosted on an XtraForm get a hook entry and the HandleDestroyed cleanup. Other
         ' grids still get the view setup and key handling.
         If grid.TopLevelControl IsNot Nothing AndAlso TypeOf grid.TopLevelControl Is XtraForm Then
             resetFormNameHookData = True
-            formName = CType(grid.TopLevelControl, XtraForm)
+            hostForm = CType(grid.TopLevelControl, XtraForm)
         End If
         If resetFormNameHookData = True Then
             SyncLock _gridHookCache
                 Dim gridHook As GridHelperHook
-                If _gridHookCache.ContainsKey(formName.Name) = False Then
+                If _gridHookCache.ContainsKey(hostForm.Name) = False Then
                     gridHook = New GridHelperHook()
                 Else
-                    gridHook = _gridHookCache(formName.Name)
+                    gridHook = _gridHookCache(hostForm.Name)
                 End If
                 gridHook.SaveButtonDirtyEnablerDelegate = Nothing
                 gridHook.SaveButton = Nothing
                 ' The structure copy has to be written back for the reset to take effect. Clearing
                 ' the delegate and button here means dirty notifications stop for every grid of
                 ' the same form hooked earlier through the save-button overload.
-                _gridHookCache(formName.Name) = gridHook
+                _gridHookCache(hostForm.Name) = gridHook
             End SyncLock
         End If
 
@@ -351,13 +351,13 @@ Public NotInheritable Class GridViewHelper
 
         ' Setup some notifications to the top level form when there are changes
         ' this call will allow you to track when the grid changes.
-        Dim formName As XtraForm = CType(grid.TopLevelControl, XtraForm)
+        Dim hostForm As XtraForm = CType(grid.TopLevelControl, XtraForm)
         SyncLock _gridHookCache
             Dim gridHook As GridHelperHook
-            If _gridHookCache.ContainsKey(formName.Name) = False Then
+            If _gridHookCache.ContainsKey(hostForm.Name) = False Then
                 gridHook = New GridHelperHook()
             Else
-                gridHook = _gridHookCache(formName.Name)
+                gridHook = _gridHookCache(hostForm.Name)
             End If
             gridHook.SaveButtonDirtyEnablerDelegate = saveButtonDirtyEnablerDelegate
             gridHook.SaveButton = saveButton
@@ -366,7 +366,7 @@ Public NotInheritable Class GridViewHelper
             gridHook.SaveButton.Enabled = False
             ' Written back because GridHelperHook is a value type. A later call for another grid
             ' on the same form replaces this delegate and button.
-            _gridHookCache(formName.Name) = gridHook
+            _gridHookCache(hostForm.Name) = gridHook
         End SyncLock
 
         For Each view As GridView In grid.ViewCollection
@@ -1196,7 +1196,7 @@ Public NotInheritable Class GridViewHelper
                 ' Set the check with less padding is so small - less than 14 px will
                 ' cause us to display incorrectly - so this safeguard is just eye-candy
                 ' so if the cell is too small, just max-out our padding to be 0px.
-                Dim multiplier As Integer = Convert.ToInt32(CDbl(e.Bounds.Width - 14) / 2)
+                Dim horizontal As Integer = Convert.ToInt32(CDbl(e.Bounds.Width - 14) / 2)
                 Dim vertical As Integer = Convert.ToInt32(CDbl(e.Bounds.Height - 14) / 2)
                 ' Example: height 20 gives 3. Height 17 gives 1.5, which rounds to 2 and is then
                 ' raised to the 3 px minimum.
@@ -1205,7 +1205,7 @@ Public NotInheritable Class GridViewHelper
                 ' Update the rectangle for the checkbox.  Note that 14x14 px
                 ' is a magic number for the bounding rectangle that check edits take
                 checkEditSelectAllRectangle = New Rectangle( _
-                    e.Bounds.Left + multiplier, _
+                    e.Bounds.Left + horizontal, _
                     e.Bounds.Top + vertical, _
                     12, 12)
 
