@@ -81,7 +81,7 @@ Public Class CRMCredentialManager
             dalBase.CreateConnection(Support.DatabaseHelper.ConnectionString)
             dalBase.Command.CommandType = CommandType.StoredProcedure
             dalBase.Command.CommandText = "G_ExtrasData_GetInfoByExtraId"
-            dalBase.AddParameter("@ExtraID", 60)
+            dalBase.AddParameter("@ExtraID", Support.Constants.EXTRA_ID)
 
             Using dtExtrasData As DataTable = dalBase.ExecuteDataTable()
                 For Each dr As DataRow In dtExtrasData.Rows
@@ -141,19 +141,17 @@ Public Class CRMCredentialManager
             Salt = encrypter.Salt
         End If
 
-        ' Record types 1 and 2 must stay equal to the values LoadValues reads as UserName and
-        ' Password, or saved rows will not load back.
         If UserNameDataId = -1 Then
             ' Keeping the returned ID makes the next save an update instead of a second row.
-            UserNameDataId = InsertRecord(1, UserName, "")
+            UserNameDataId = InsertRecord(CRMExtraRecordType.UserName, UserName, "")
         Else
-            UpdateRecord(UserNameDataId, 1, UserName, "")
+            UpdateRecord(UserNameDataId, CRMExtraRecordType.UserName, UserName, "")
         End If
 
         If PasswordDataId = -1 Then
-            PasswordDataId = InsertRecord(2, Password, Salt)
+            PasswordDataId = InsertRecord(CRMExtraRecordType.Password, Password, Salt)
         Else
-            UpdateRecord(PasswordDataId, 2, Password, Salt)
+            UpdateRecord(PasswordDataId, CRMExtraRecordType.Password, Password, Salt)
         End If
     End Sub
     Private Sub UpdateRecord(ByVal extraDataID As Integer, ByVal recordType As Integer, ByVal data1 As String, ByVal data2 As String)
@@ -164,7 +162,7 @@ Public Class CRMCredentialManager
             dalBase.Command.CommandText = "G_ExtrasData_UpdateRecord"
 
             dalBase.AddParameter("@ExtraDataID", extraDataID)
-            dalBase.AddParameter("@ExtraID", 60)
+            dalBase.AddParameter("@ExtraID", Support.Constants.EXTRA_ID)
             dalBase.AddParameter("@RecordType", recordType)
             dalBase.AddParameter("@SchoolID", 0)
             dalBase.AddParameter("@KeyValue", FrmWaitListSchoolMaintenance.UserId)
@@ -184,7 +182,7 @@ Public Class CRMCredentialManager
             dalBase.Command.CommandType = CommandType.StoredProcedure
             dalBase.Command.CommandText = "G_ExtrasData_Insert"
 
-            dalBase.AddParameter("@ExtraID", 60)
+            dalBase.AddParameter("@ExtraID", Support.Constants.EXTRA_ID)
             dalBase.AddParameter("@RecordType", recordType)
             dalBase.AddParameter("@SchoolID", 0)
             dalBase.AddParameter("@KeyValue", FrmWaitListSchoolMaintenance.UserId)
@@ -209,7 +207,7 @@ Public Class CRMCredentialManager
             dalBase.Command.CommandType = CommandType.StoredProcedure
             dalBase.Command.CommandText = "G_ExtrasData_GetInfoByExtraIdSchoolIdTypeId"
 
-            dalBase.AddParameter("@ExtraID", 60)
+            dalBase.AddParameter("@ExtraID", Support.Constants.EXTRA_ID)
             dalBase.AddParameter("@SchoolID", schoolId)
             dalBase.AddParameter("@RecordType", CRMExtraRecordType.Location)
 
@@ -258,7 +256,7 @@ Public Class CRMCredentialManager
             ' The command is inline SQL, so this Text setting must come after the StoredProcedure
             ' setting above to take effect.
             dalBase.Command.CommandType = CommandType.Text
-            dalBase.AddParameter("@ExtraID", 60)
+            dalBase.AddParameter("@ExtraID", Support.Constants.EXTRA_ID)
             dalBase.AddParameter("@SchoolID", schoolId)
             dalBase.AddParameter("@RecordType", CRMExtraRecordType.Location)
             dalBase.AddParameter("@KeyValue", crmLocationId)
@@ -280,7 +278,7 @@ Public Class CRMCredentialManager
             dalBase.Command.CommandType = CommandType.StoredProcedure
             dalBase.Command.CommandText = "G_ExtrasData_GetInfoByExtraIdSchoolIdTypeId"
 
-            dalBase.AddParameter("@ExtraID", 60)
+            dalBase.AddParameter("@ExtraID", Support.Constants.EXTRA_ID)
             dalBase.AddParameter("@SchoolID", schoolId)
             dalBase.AddParameter("@RecordType", CRMExtraRecordType.Synch)
 
@@ -322,7 +320,7 @@ Public Class CRMCredentialManager
             dalBase.Command.CommandText = cmdText
 
             dalBase.Command.CommandType = CommandType.Text
-            dalBase.AddParameter("@ExtraID", 60)
+            dalBase.AddParameter("@ExtraID", Support.Constants.EXTRA_ID)
             dalBase.AddParameter("@SchoolID", schoolId)
             dalBase.AddParameter("@RecordType", CRMExtraRecordType.Synch)
             dalBase.AddParameter("@KeyValue", "CRM_Use_Old_Sync")

@@ -60,7 +60,7 @@ Public Class FrmWaitListExport
 
             ' Logged only after the file was written without error. A failed write skips the audit
             ' entry.
-            ExtraTracking.LogToZalnevel(0,
+            ExtraTracking.LogToZalnevel(EventLogSeverity.Information,
                                        0,
                                        AppLink.ExportGifts,
                                        _UserId,

@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
 
                         ' The detail field is accounts and payors joined by a bar. For example, 12
                         ' accounts and 15 payors give "12|15".
-                        ExtraTracking.PostExtraTrackingRecord(bamId, 60, _schoolId, userName, syncResult.IsSyncOn.ToString, CStr(String.Format("{0}|{1}", syncResult.TotalAccounts, syncResult.TotalPayors)), appVersion)
+                        ExtraTracking.PostExtraTrackingRecord(bamId, ExtraTracking.ExtraTypes.WaitListSync, _schoolId, userName, syncResult.IsSyncOn.ToString, String.Format("{0}|{1}", syncResult.TotalAccounts, syncResult.TotalPayors), appVersion)
                     End If
 
                 Else

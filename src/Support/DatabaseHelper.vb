@@ -249,7 +249,7 @@ Public NotInheritable Class DatabaseHelper
 		If value Is Nothing OrElse value Is DBNull.Value Then
 			' NULL becomes the 1/1/1900 sentinel instead of Nothing, so callers must test for that
 			' date.
-			Return #1/1/1900#
+			Return Constants.NULL_DATE
 		Else
 			Return CDate(value)
 		End If

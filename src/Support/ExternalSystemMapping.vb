@@ -32,7 +32,7 @@ Public NotInheritable Class ExternalSystemMapping
   Public Shared Sub RetrieveMappingKeys()
 
     ' Creates the person map row if it is missing. 11 is the ID used only for that first insert.
-    _personMappingKey = MappingKey(60, "CCCRM PersonID", "G_Person", "11")
+    _personMappingKey = MappingKey(Constants.EXTRA_ID, "CCCRM PersonID", "G_Person", "11")
   End Sub
 
   Public Shared Function MapKeysQuery(ContactMappingKey As String) As String

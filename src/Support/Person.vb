@@ -799,8 +799,8 @@ Namespace Support
 
 			' Either date equal to 1900-01-01 or 2070-12-31 gives -1, which callers treat as an
 			' age that cannot be worked out.
-			If birthDate <> New Date(1900, 1, 1) AndAlso birthDate <> New Date(2070, 12, 31) AndAlso
-				 keyDate <> New Date(1900, 1, 1) AndAlso keyDate <> New Date(2070, 12, 31) Then
+			If birthDate <> Constants.MIN_DATE AndAlso birthDate <> Constants.MAX_DATE AndAlso
+				 keyDate <> Constants.MIN_DATE AndAlso keyDate <> Constants.MAX_DATE Then
 				' DateDiff counts month boundaries crossed and ignores the day. For birth
 				' 2020-03-15 and key 2021-03-10 it gives 12, and the day check below brings it to
 				' 11 completed months.

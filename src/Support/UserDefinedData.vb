@@ -118,8 +118,8 @@ Public NotInheritable Class UserDefinedData
             ' stored again.
             If Not Value.Equals(_datValue) Then
                 'Compare the value to the minimum date that can be stored...1/1/1900
-                If Value < #1/1/1900# Then
-                    Value = #1/1/1900#
+                If Value < Constants.MIN_DATE Then
+                    Value = Constants.MIN_DATE
                 End If
                 _datValue = Value
                 NotifyPropertyChanged("DatValue")

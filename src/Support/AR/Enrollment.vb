@@ -87,7 +87,7 @@ Namespace Support.AR
 
 			' Only the date part is compared, so any time on 2070-12-31 counts as open-ended.
 			If (existingRecord.EnrollmentStatusTId <> Me.EnrollmentStatusTId AndAlso _
-				existingRecord.EndDate.Date = New Date(2070, 12, 31)) Then
+				existingRecord.EndDate.Date = Constants.MAX_DATE) Then
 				existingRecord.BeginEdit()
 				' The old period ends one minute before the new one starts, so the two never
 				' overlap. A start of 1 March 00:00 gives an end of the last day of February at
@@ -131,7 +131,7 @@ Namespace Support.AR
 				Me.Save(dal.Transaction)
 				Return True
 			ElseIf (existingRecord.EnrollmentStatusTId <> Me.EnrollmentStatusTId AndAlso _
-				existingRecord.EndDate.Date = New Date(2070, 12, 31)) Then
+				existingRecord.EndDate.Date = Constants.MAX_DATE) Then
 				existingRecord.BeginEdit()
 				existingRecord.EndDate = Me.StartDate.Date.AddMinutes(-1)
 				existingRecord.EndEdit()
