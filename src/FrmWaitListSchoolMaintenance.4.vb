@@ -47,7 +47,6 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
 
             Dim enrolled As Boolean = False
             Dim childID As Integer
-            Dim qaString As String
             Dim childList As New List(Of WaitlistChild)
             Dim m As DataRowView = CType(GV_Child.GetRow(GV_Child.FocusedRowHandle), DataRowView)
             Dim sponsorCrmInfo As String
@@ -96,8 +95,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
                 wc.DOB = Date.Parse(m.Item("DOB").ToString())
                 ' For the focused child the marketing text comes from the two rich edit controls
                 ' as shown. Siblings below use the stored CRMInfo values instead.
-                qaString = BuildQaCrmString(comment, RECParent.Text.Trim, RECChild.Text.Trim)
-                wc.QAString = qaString
+                wc.QAString = BuildQaCrmString(comment, RECParent.Text.Trim, RECChild.Text.Trim)
                 childList.Add(wc)
                 ' Remembered so the sibling loop does not add the focused child a second time. On
                 ' the already-imported path it keeps its default value.
@@ -137,8 +135,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
                         comment = DirectCast(_workDs.Tables("Child").Rows(j)("Comment"), String)
                         ' The sponsor's CRMInfo is passed as the parent text, and the sibling's
                         ' own CRMInfo as the child text.
-                        qaString = BuildQaCrmString(comment, sponsorCrmInfo, DirectCast(_workDs.Tables("Child").Rows(j)("CRMInfo"), String))
-                        wc.QAString = qaString
+                        wc.QAString = BuildQaCrmString(comment, sponsorCrmInfo, DirectCast(_workDs.Tables("Child").Rows(j)("CRMInfo"), String))
                         childList.Add(wc)
                     End If
                 Next

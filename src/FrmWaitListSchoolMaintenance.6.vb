@@ -340,9 +340,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
             halfDayCount += 1
         End If
 
-        Dim returnString As String = String.Format("<li>Full Days: {0}</li>{1}<li>Half Days: {2}</li>", fullDayCount, Environment.NewLine, halfDayCount)
-
-        Return returnString
+        Return String.Format("<li>Full Days: {0}</li>{1}<li>Half Days: {2}</li>", fullDayCount, Environment.NewLine, halfDayCount)
 
     End Function
 
@@ -466,7 +464,6 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
     ''' </summary>
     Private Function BuildQaCrmString(ByVal comment As String, ByVal sponsorCRMComment As String, ByVal childCRMComment As String) As String
 
-        Dim returnComment As String
         Dim scheduleComment As String = ""
         Dim tempComment As String
 
@@ -498,9 +495,7 @@ Partial Friend NotInheritable Class FrmWaitListSchoolMaintenance
             scheduleComment = scheduleComment & String.Format("---------------------------------{0}", Environment.NewLine)
         End If
 
-        returnComment = scheduleComment
-
-        Return returnComment
+        Return scheduleComment
 
     End Function
 

@@ -216,7 +216,7 @@ Partial Class FrmWaitlistEnrollment
         End If
 
         Dim classrooms As ClassroomCollection
-        classrooms = ClassroomCollection.LoadBySchoolIDNew(Integer.Parse(_originalSchoolID.ToString), False)
+        classrooms = ClassroomCollection.LoadBySchoolIDNew(_originalSchoolID, False)
         ' "Unknown" with key -1 always comes first and matches the ClassroomID reset below.
         _classroomList.Add(New LUEClassIntegerKey("Unknown", -1))
 

@@ -36,7 +36,6 @@ Public NotInheritable Class ExternalSystemMapping
   End Sub
 
   Public Shared Function MapKeysQuery(ContactMappingKey As String) As String
-    Dim sql As String
     Dim mappingKeyValue As Integer
     Dim keyText As String = "NULL"
     ' Only text that parses as an integer reaches the SQL. Anything else becomes NULL, and the
@@ -45,7 +44,7 @@ Public NotInheritable Class ExternalSystemMapping
 
     ' The executing command must supply @SchoolID. The left join with the IS NULL test skips child
     ' relations already keyed for this school and map, so rerunning adds no duplicates.
-    sql = String.Format(
+    Return String.Format(
         "
 				DECLARE @ContactMappingKey INT = {0};                     
 
@@ -60,8 +59,6 @@ Public NotInheritable Class ExternalSystemMapping
                 WHERE esk.InternalIntID is null 
 				AND cs.SchoolID = @SchoolID; 
             ", keyText)
-
-    Return sql
   End Function
 
 

@@ -440,9 +440,7 @@ Namespace Support
 					' needs its stream for as long as the image is used. Each read decodes a new
 					' Image, which the caller owns and should dispose.
 					Dim ms As New IO.MemoryStream(Me._photoData)
-					Dim retval As Image
-					retval = Image.FromStream(ms)
-					Return retval
+					Return Image.FromStream(ms)
 				End If
 				Return Nothing
 			End Get

@@ -53,7 +53,6 @@ Namespace Support
 			' Counts from DateTime.MinValue, so 1440 rolls to the next day and shows as midnight.
 			' Negative minutes throw.
 			Dim duration As DateTime = New DateTime
-			duration = duration
 			duration = duration.AddMinutes(minutes)
 			' Formatted with the current culture, so the text varies by user locale.
 			Return duration.ToShortTimeString()
@@ -70,7 +69,6 @@ Namespace Support
 		''' </returns>
 		Public Shared Function IntToDateTime(minutes As Integer) As DateTime
 			Dim duration As DateTime = New DateTime
-			duration = duration
 
 			' 90 gives 01:30 on the first day of DateTime.MinValue.
 			Return duration.AddMinutes(minutes)

@@ -358,10 +358,10 @@ Namespace Support.AR
 
                 ' These are the values as last loaded, so the procedure can match the row only if
                 ' nobody has changed it since.
-                dal.AddParameter("@originalSchoolId", CInt(originalData.SchoolId))
-                dal.AddParameter("@originalPersonId", CInt(originalData.PersonId))
-                dal.AddParameter("@originalFoodStatusId", CInt(originalData.FoodStatusId))
-                dal.AddParameter("@originalPrimaryWorkAreaId", CInt(originalData.PrimaryWorkAreaId))
+                dal.AddParameter("@originalSchoolId", originalData.SchoolId)
+                dal.AddParameter("@originalPersonId", originalData.PersonId)
+                dal.AddParameter("@originalFoodStatusId", originalData.FoodStatusId)
+                dal.AddParameter("@originalPrimaryWorkAreaId", originalData.PrimaryWorkAreaId)
 
                 ' Zero affected rows means the row was changed or removed after loading. The
                 ' exception leaves the transaction uncommitted.

@@ -94,8 +94,7 @@ Namespace Support.Forms
             ' step works on the stored record.
             Dim selectedRow As Person = CType(GridView1.GetRow(GridView1.FocusedRowHandle), Person)
             If selectedRow Is Nothing Then Exit Sub
-            Dim r As Int32 = selectedRow.PersonId
-            _personReconciled = Global.TelmeTia.Support.Person.Load(r, True, True)
+            _personReconciled = Global.TelmeTia.Support.Person.Load(selectedRow.PersonId, True, True)
             If ReconcileDriver() Then
                 Grp_Reconcile.Visible = True
                 Grp_SearchResults.Visible = False

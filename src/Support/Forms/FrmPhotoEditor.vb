@@ -190,8 +190,8 @@ Namespace Support.Forms
             p.Width = 1
             ' The guide lines run from 40 to 102, 62 px centred on 71, and sit 15 px inside the
             ' top and bottom (175 = 190 - 15).
-            e.Graphics.DrawLine(p, CInt(_prvBoxLeft + 40), CInt(_prvBoxTop + 15), CInt(_prvBoxLeft + 102), CInt(_prvBoxTop + 15))
-            e.Graphics.DrawLine(p, CInt(_prvBoxLeft + 40), CInt(_prvBoxTop + 175), CInt(_prvBoxLeft + 102), CInt(_prvBoxTop + 175))
+            e.Graphics.DrawLine(p, _prvBoxLeft + 40, _prvBoxTop + 15, _prvBoxLeft + 102, _prvBoxTop + 15)
+            e.Graphics.DrawLine(p, _prvBoxLeft + 40, _prvBoxTop + 175, _prvBoxLeft + 102, _prvBoxTop + 175)
           End Using
         End If
       Catch ex As Exception
