@@ -216,6 +216,9 @@ Public Class FrmCRMStatusMapping
             ' LoadCRMStatusesAndReasons shows its own error messages and does not rethrow, so
             ' control continues to the lines below either way.
             LoadCRMStatusesAndReasons()
+            ' The lookup editors hold copies of the lists, so they are filled again from the new ones.
+            LoadCRMStatusLUEData(_crmStatusList)
+            LoadCRMReasonLUEData(_crmReasonList)
 
             'Load LookupEdited with Zalnevel/CRM Status Mappings
             LoadZalnevelStatusMapping()

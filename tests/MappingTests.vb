@@ -148,6 +148,28 @@ Public Class MappingTests
     End Sub
 
     <Fact>
+    Public Sub StatusesDownloadedAfterALoadThatCouldNotSignInAreOfferedInTheDropdowns()
+        ' Nothing is stored for user 35, so the load cannot sign in; the login prompt then stores the credentials.
+        UseDatabase(35)
+        Try
+            Using form As New FrmCRMStatusMapping With {.UserId = 35, .SchoolId = SchoolId}
+                WithDialogsClosed(Sub() CallMember(form, "FrmCRMStatusMapping_Load", form, EventArgs.Empty))
+                Assert.Empty(CType(form.LUE_CRMStatuses.DataSource, IList))
+                Dim credentials As New CRMCredentialManager With {.UserName = CrmUserName, .Password = CrmPassword}
+                credentials.SaveValues(True)
+                form.IsAuthenticated = True
+
+                WithDialogsClosed(Sub() CallMember(form, "BtnDownLoadCRMLocations_Click", form, EventArgs.Empty))
+                Assert.Equal({"", "Waitlist", "Enrolled", "Withdrawn", "Tour Scheduled"}, CType(form.LUE_CRMStatuses.DataSource, IList).Cast(Of CRMData.CRMEnrollmentStatus)().Select(Function(s) s.Name).ToArray())
+                Assert.Contains(CType(form.LUE_CRMReasons.DataSource, IList).Cast(Of CRMData.CRMEnrollmentStatusReason)(), Function(r) r.Value = "Part time")
+            End Using
+        Finally
+            QueryValue("DELETE FROM G_ExtrasData WHERE ExtraID = 60 AND KeyValue = '35'")
+            UseDatabase()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OpeningTheReasonOfAStatusWithoutReasonsClearsTheStoredReason()
         Prepare()
         AddEnrollmentStatus(9803, "Mapping Test Stale Reason")
