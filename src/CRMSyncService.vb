@@ -1254,7 +1254,8 @@ Public Class CRMSyncService
 
             Dim offSet As Integer = itemCount
 
-            If offSet >= total Then
+            ' An empty page ends the read as well: without X-Total-Count the total stays 500.
+            If offSet >= total OrElse centerPage.Count = 0 Then
                 Exit Do
             End If
 
@@ -1346,7 +1347,8 @@ Public Class CRMSyncService
 
             Dim offSet As Integer = itemCount
 
-            If offSet >= total Then
+            ' An empty page ends the read as well: without X-Total-Count the total stays 500.
+            If offSet >= total OrElse enrollmentPage.Count = 0 Then
                 Exit Do
             End If
 
@@ -1469,7 +1471,8 @@ Public Class CRMSyncService
 
             Dim offSet As Integer = itemCount
 
-            If offSet >= total Then
+            ' An empty page ends the read as well: without X-Total-Count the total stays 500.
+            If offSet >= total OrElse statusPage.Count = 0 Then
                 Exit Do
             End If
 
@@ -1578,7 +1581,8 @@ Public Class CRMSyncService
 
             Dim offSet As Integer = itemCount
 
-            If offSet >= total Then
+            ' An empty page ends the read as well: without X-Total-Count the total stays 500.
+            If offSet >= total OrElse statusReasonPage.Count = 0 Then
                 Exit Do
             End If
 
@@ -1760,7 +1764,8 @@ Public Class CRMSyncService
 
             Dim offSet As Integer = itemCount
 
-            If offSet >= total Then
+            ' An empty page ends the read as well: without X-Total-Count the total stays 500.
+            If offSet >= total OrElse familyPage.Count = 0 Then
                 Exit Do
             End If
 

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Net
 Imports Newtonsoft.Json.Linq
 Imports TelmeTia.Support
 Imports TelmeTia.Support.AR
@@ -166,6 +167,69 @@ Public Class DataLayerTests
         End Using
         Dim refused = Assert.ThrowsAny(Of Exception)(Function() New CRMSyncService(ConnectionString, SupervisorId, CrmUserName, "Passw0rd?"))
         Assert.Contains("401", refused.Message)
+    End Sub
+
+    ''' <summary>
+    ''' A server that sends no X-Total-Count: each request goes on to the CRM stand-in and its answer comes back without
+    ''' that header. From the 20th request on it answers 500, so that a read which never ends fails instead.
+    ''' </summary>
+    Private Shared Function ForwardWithoutTotalCount(ByVal crmBaseUrl As String) As HttpListener
+        Dim free As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        free.Start()
+        Dim port As Integer = CType(free.LocalEndpoint, IPEndPoint).Port
+        free.Stop()
+        Dim listener As New HttpListener()
+        listener.Prefixes.Add($"http://127.0.0.1:{port}/")
+        listener.Start()
+        Dim crmRoot As String = New Uri(crmBaseUrl).GetLeftPart(UriPartial.Authority)
+        Dim count As Integer = 0
+        Threading.Tasks.Task.Run(
+            Sub()
+                Do ' GetContext throws once the listener is stopped, which ends this task.
+                    Dim context As HttpListenerContext = listener.GetContext()
+                    count += 1
+                    If count >= 20 Then
+                        context.Response.StatusCode = 500
+                    Else
+                        Dim forward As HttpWebRequest = WebRequest.CreateHttp(crmRoot & context.Request.Url.PathAndQuery)
+                        forward.Method = context.Request.HttpMethod
+                        If context.Request.Headers("Authorization") IsNot Nothing Then forward.Headers.Add("Authorization", context.Request.Headers("Authorization"))
+                        If context.Request.HasEntityBody Then
+                            forward.ContentType = context.Request.ContentType
+                            Using body As Stream = forward.GetRequestStream()
+                                context.Request.InputStream.CopyTo(body)
+                            End Using
+                        End If
+                        Using answer As HttpWebResponse = CType(forward.GetResponse(), HttpWebResponse)
+                            context.Response.ContentType = answer.ContentType
+                            answer.GetResponseStream().CopyTo(context.Response.OutputStream)
+                        End Using
+                    End If
+                    context.Response.Close()
+                Loop
+            End Sub)
+        Return listener
+    End Function
+
+    <Fact>
+    Public Sub CrmReadsEachListToItsEndWhenTheServerSendsNoTotalCount()
+        UseDatabase()
+        Dim crmBaseUrl As String = CStr(Global.TelmeTia.My.MySettings.Default("CrmDataSyncApiBaseUrl"))
+        Dim listener As HttpListener = ForwardWithoutTotalCount(crmBaseUrl)
+        Try
+            Global.TelmeTia.My.MySettings.Default("CrmDataSyncApiBaseUrl") = listener.Prefixes.First().TrimEnd("/"c) & New Uri(crmBaseUrl).AbsolutePath
+            Using service As New CRMSyncService(ConnectionString, SupervisorId, CrmUserName, CrmPassword)
+                Assert.Equal(3, service.GetCenters(String.Empty).Count)
+                Assert.Equal(4, service.GetEnrollmentStatuses().Count)
+                Assert.Equal(2, service.GetEnrollmentStatusReasons(3).Count)
+                Assert.NotEmpty(service.GetEnrollments())
+                ' Other tests complete the export of this organization's families, so the list may be empty by now.
+                Assert.NotNull(service.GetFamilies("7002"))
+            End Using
+        Finally
+            listener.Stop()
+            UseDatabase()
+        End Try
     End Sub
 
     <Fact>
